@@ -3,6 +3,17 @@ Public Class MDBAccess
 
     Private Com As common
 
+    ''' <summary>
+    ''' Access report control type codes as the work database stores them.
+    ''' </summary>
+    Public Enum ControlTypeCode
+        Lavel = 100
+        Rectangle = 101
+        Line = 102
+        OLEObject = 103
+        TextBox = 109
+    End Enum
+
     Public Sub New(ByVal Comm As common)
         Me.Com = Comm
     End Sub

@@ -2,20 +2,6 @@ Imports System.IO
 
 Partial Module ZZPrint
 
-#Region "Win32API関連"
-    ''' <summary>
-    ''' GetDirName calls this with drive roots from "A:\" to "Z:\" and compares the result with
-    ''' GetDrv values.
-    ''' </summary>
-    Public Declare Function GetDriveType Lib "kernel32" _
-    Alias "GetDriveTypeA" (ByVal nDrive As String) As Integer
-    ''' <summary>
-    ''' The API writes into the string passed as lpReturnedString, which is why iReadIniFile
-    ''' preallocates a buffer full of NULs.
-    ''' </summary>
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-#End Region
-
 #Region "共通定数"
     ''' <summary>
     ''' Results of sFileAccess are compared with these values; ATTR_NORMAL (0) is treated as an

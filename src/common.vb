@@ -458,6 +458,18 @@ End Class
 Public Class common
 
     Public Const VersionString As String = "Version 1.0.0 "
+
+    ''' <summary>
+    ''' Access report section numbers as the work database stores them.
+    ''' </summary>
+    Public Enum ReportSection
+        Detail = 0
+        FormHeder = 1
+        FormFooter = 2
+        PageHeder = 3
+        PageFooter = 4
+    End Enum
+
     Private DebugMode As String
     Private DebugAppPath As String
 

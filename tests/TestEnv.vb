@@ -1,0 +1,81 @@
+Imports Mono.Data.Sqlite
+
+''' <summary>
+''' What the tests share: the program's own settings object, a scratch folder, a small Access file
+''' (a SQLite file with one table) and a work database filled as the analysis engine fills it.
+''' Modal message boxes are read and closed from a WinForms timer.
+''' </summary>
+Friend Module TestEnv
+
+    ''' <summary>The program root: the parent of bin, where Obledor.exe and the tests run.</summary>
+    Friend ReadOnly Property Root As String
+        Get
+            Return Path.GetDirectoryName(Path.GetDirectoryName(GetType(common).Assembly.Location))
+        End Get
+    End Property
+
+    Friend Function NewCom() As common
+        Return New common(Root)
+    End Function
+
+    ''' <summary>A new empty folder under the system's temp folder.</summary>
+    Friend Function ScratchFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "obledor-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    Friend Sub RunSql(ByVal file As String, ByVal sql As String)
+        Using conn As New SqliteConnection("Data Source=" & file)
+            conn.Open()
+            Using cmd As New SqliteCommand(sql, conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>An Access file as it is here: a SQLite file with a Customers table.</summary>
+    Friend Function AccessFile(ByVal folder As String) As String
+        Dim file As String = Path.Combine(folder, "Sales.mdb")
+        RunSql(file, "CREATE TABLE Customers (ID INTEGER PRIMARY KEY, CustName TEXT, Vip INTEGER, Kind INTEGER);" &
+               "INSERT INTO Customers VALUES (1, 'Alpha', 1, 1); INSERT INTO Customers VALUES (2, 'Beta', 0, 2);")
+        Return file
+    End Function
+
+    ''' <summary>Copies the work-database template over Com.MDBFile and adds the engine's rows.</summary>
+    Friend Sub FillWorkDatabase(ByVal Com As common, ByVal sql As String)
+        File.Copy(Com.MdbCopyPath & "ac.mdb", Com.MDBFile, True)
+        If sql <> "" Then RunSql(Com.MDBFile.Replace("\", "/"), sql)
+    End Sub
+
+    ''' <summary>
+    ''' Runs action while a timer reads and closes every message box that opens; returns their texts.
+    ''' </summary>
+    Friend Function Messages(ByVal action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If f.GetType().Name = "MessageBoxForm" Then
+                        seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            action()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>The open forms of one type.</summary>
+    Friend Function OpenForms(Of T As Form)() As List(Of T)
+        Return Application.OpenForms.OfType(Of T)().ToList()
+    End Function
+
+End Module
