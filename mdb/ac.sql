@@ -72,7 +72,6 @@ INSERT INTO TranslateControle VALUES (122, 0, 'System.Windows.Forms.CheckBox', 1
 -- Access properties the converter does not write itself (vbVarType 2/3 number, 8 text, 11 Boolean)
 INSERT INTO TranslateProperty VALUES (0, 'Caption', 0, 'Text', 8);
 INSERT INTO TranslateProperty VALUES (100, 'Caption', 0, 'Text', 8);
-INSERT INTO TranslateProperty VALUES (104, 'Caption', 0, 'Text', 8);
 INSERT INTO TranslateProperty VALUES (105, 'Caption', 0, 'Text', 8);
 INSERT INTO TranslateProperty VALUES (106, 'Caption', 0, 'Text', 8);
 INSERT INTO TranslateProperty VALUES (107, 'Caption', 0, 'Text', 8);

@@ -503,7 +503,7 @@ Public Class FormConvart
                     Next
 
                     ' xsd.exe is taken from Com.SDKPath and runs in the output folder with /d
-                    ' /l:vb, so the VB data set class lands next to the .xsd that CreateVBPJ
+                    ' /l:VB after the schema, so the VB data set class lands next to the .xsd that CreateVBPJ
                     ' lists. The quotes around the schema path keep spaces in OutputPath from
                     ' splitting the argument.
                     strDataBase = Com.SDKPath
@@ -512,7 +512,7 @@ Public Class FormConvart
                     psi.WorkingDirectory = Com.OutputPath
                     psi.WindowStyle = ProcessWindowStyle.Minimized
                     psi.FileName = strDataBase + "\xsd.exe"
-                    psi.Arguments = "/d /l:vb """ + XsdFileString + """"
+                    psi.Arguments = """" + XsdFileString + """ /d /l:VB"
                     ProcessPgm = Process.Start(psi)
 
                     ' WaitForExit waits at most 60 seconds. On timeout the user chooses: Retry

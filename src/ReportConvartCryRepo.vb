@@ -186,9 +186,9 @@ Public Class ReportConvartCryRepo
                     si.WorkingDirectory = Com.OutputPath
                     si.WindowStyle = ProcessWindowStyle.Minimized
                     si.FileName = SDKPath & "\xsd.exe"
-                    ' /d asks xsd.exe for a typed DataSet and /l:vb for Visual Basic; the path is
+                    ' The schema comes first; /d asks xsd.exe for a typed DataSet and /l:VB for Visual Basic; the path is
                     ' quoted so folders containing spaces still work.
-                    si.Arguments = "/d /l:vb """ & XsdFile & """"
+                    si.Arguments = """" & XsdFile & """ /d /l:VB"
                     p = Process.Start(si)
 
                     ' WaitForExit returns False when xsd.exe is still running after 60 seconds,

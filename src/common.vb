@@ -793,13 +793,12 @@ Public Class common
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub FileDelete()
-        ' File names on Windows are case-insensitive, so "AC.mdb" is the same file MDBFile
-        ' returns. File.Delete does not throw when the file is already gone, so this can run
+        ' File.Delete does not throw when the file is already gone, so this can run
         ' repeatedly.
         Dim strfile As String
         Dim strExt As String
         '一時フォルダのbmpを削除する
-        System.IO.File.Delete(TempPath & "AC.mdb")
+        System.IO.File.Delete(MDBFile)
         For Each strfile In System.IO.Directory.GetFiles(TempPath)
             ' Only the last three characters are compared, lowercased, so "Logo.BMP" and
             ' "chart.emf" are both deleted.

@@ -16,11 +16,12 @@ Public Class Step1Tests
         Dim folder As String = ScratchFolder()
         Dim frm As frmStart = ShownStep1(AccessFile(folder), folder)
         File.Delete(frm.CommonObj.MDBFile)
+        Dim step2Before As Integer = OpenForms(Of frmMain)().Count
         Dim seen As List(Of String) = Messages(Sub() frm.btnNext.PerformClick())
         Assert.Equal({"解析プログラムでエラーが発生しました。"}, seen)
         Assert.True(File.Exists(frm.CommonObj.MDBFile))
         Assert.Equal(Path.Combine(folder, "Sales.mdb"), frm.CommonObj.MDBTargetFile)
-        Assert.Empty(OpenForms(Of frmMain)())
+        Assert.Equal(step2Before, OpenForms(Of frmMain)().Count)
         Assert.True(frm.Visible)
         frm.Dispose()
     End Sub

@@ -49,16 +49,54 @@ Friend Module TestEnv
     End Sub
 
     ''' <summary>
+    ''' A scratch folder with the Access file Sales.mdb, a logo.png and an empty out folder; the
+    ''' work database is the template filled with tests/data/sample.sql. Com points at them.
+    ''' </summary>
+    Friend Function SampleWork(ByVal Com As common) As String
+        Dim folder As String = ScratchFolder()
+        Com.MDBTargetFile = AccessFile(folder)
+        Com.OutputPath = Path.Combine(folder, "out")
+        Directory.CreateDirectory(Com.OutputPath)
+        Using logo As New Drawing.Bitmap(8, 8)
+            logo.Save(Path.Combine(folder, "logo.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        FillWorkDatabase(Com, File.ReadAllText(Path.Combine(Root, "tests", "data", "sample.sql")).Replace("@@DATA@@", folder))
+        Return folder
+    End Function
+
+    ''' <summary>Step 2 as Step 1 opens it, with an engine that answers and Step 1 hidden behind it.</summary>
+    Friend Function ShownStep2(ByVal Com As common) As frmMain
+        Dim frm As New frmMain
+        frm.CommonObj = Com
+        frm.Access2VBnetObj = New EngineThatAnswers
+        frm.prevForm = New frmStart
+        frm.Show()
+        Return frm
+    End Function
+
+    ''' <summary>
     ''' Runs action while a timer reads and closes every message box that opens; returns their texts.
     ''' </summary>
     Friend Function Messages(ByVal action As Action) As List(Of String)
+        Return Answering(action, Function(f As Form) Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Runs action while a timer closes every message box and every form for which answer gives
+    ''' a text; returns the message texts and answers in the order they came.
+    ''' </summary>
+    Friend Function Answering(ByVal action As Action, ByVal answer As Func(Of Form, String)) As List(Of String)
         Dim seen As New List(Of String)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    Dim text As String = answer(f)
                     If f.GetType().Name = "MessageBoxForm" Then
-                        seen.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                        text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                    End If
+                    If text IsNot Nothing Then
+                        seen.Add(text)
                         f.Close()
                     End If
                 Next
@@ -73,9 +111,31 @@ Friend Module TestEnv
         Return seen
     End Function
 
+    ''' <summary>Closes the forms a test left open.</summary>
+    Friend Sub CloseAll()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+    End Sub
+
     ''' <summary>The open forms of one type.</summary>
     Friend Function OpenForms(Of T As Form)() As List(Of T)
         Return Application.OpenForms.OfType(Of T)().ToList()
     End Function
 
 End Module
+
+''' <summary>An analysis engine that has done its work: tests begin behind the licence check.</summary>
+Friend Class EngineThatAnswers
+    Implements Access2VBnet.Access2VBnetMain
+
+    Friend Calls As New List(Of Integer)
+
+    Public Function Access2VBnet(ByVal TargetFile As String, ByVal WorkFile As String, ByVal Mode As Integer) As Integer Implements Access2VBnet.Access2VBnetMain.Access2VBnet
+        Calls.Add(Mode)
+        Return 0
+    End Function
+
+    Public Sub SetKey(ByVal Key As String) Implements Access2VBnet.Access2VBnetMain.SetKey
+    End Sub
+End Class
