@@ -121,8 +121,9 @@ Partial Module ZZPrint
             sExecLinebuf = LineInput(ProjectListFileNum)
             sExecLinebuf = Trim(sExecLinebuf)
             ' The code treats a False result from pStrArg1LCmp as the prefix being present, the
-            ' same convention GetDirName uses for $(CD) and $(HDISK).
-            If sExecLinebuf = C_NULL Or Not pStrArg1LCmp(FIX_LSTCMT, sExecLinebuf) Then Continue While
+            ' same convention GetDirName uses for $(CD) and $(HDISK). R lines are skipped as
+            ' CheckLstFile skips them.
+            If sExecLinebuf = C_NULL Or Not pStrArg1LCmp(FIX_LSTCMT, sExecLinebuf) Or Not pStrArg1LCmp(FIX_RESTART, sExecLinebuf) Then Continue While
             Select Case pStrICpy(sExecLinebuf, C_SPACE)
                 Case FIX_DIR
                     FileExecName = GetDirName(pStrIrCpy(sExecLinebuf, C_SPACE)) 'A2VファイルPath

@@ -97,7 +97,7 @@ Friend Module TestEnv
                     End If
                     If text IsNot Nothing Then
                         seen.Add(text)
-                        f.Close()
+                        If f.Visible Then f.Close()
                     End If
                 Next
             End Sub
@@ -109,6 +109,25 @@ Friend Module TestEnv
             timer.Dispose()
         End Try
         Return seen
+    End Function
+
+    ''' <summary>
+    ''' Answers Mono's file dialog: types FileName into its name box and presses Open, or presses
+    ''' Cancel when FileName is Nothing. Other forms are left alone.
+    ''' </summary>
+    Friend Function FileDialogAnswer(ByVal FileName As String) As Func(Of Form, String)
+        Return Function(f As Form)
+                   If f.GetType().Name <> "DialogForm" OrElse Not f.Visible Then Return Nothing
+                   Dim dialog As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                   Dim field As Func(Of String, Object) = Function(name) GetType(FileDialog).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+                   If FileName Is Nothing Then
+                       CType(field("cancelButton"), Button).PerformClick()
+                       Return "cancelled"
+                   End If
+                   CType(field("fileNameComboBox"), ComboBox).Text = FileName
+                   CType(field("openSaveButton"), Button).PerformClick()
+                   Return "opened"
+               End Function
     End Function
 
     ''' <summary>Closes the forms a test left open.</summary>
