@@ -2,7 +2,6 @@
 Public Class ConversionTests
 
     Private Function Converted(ByVal Com As common, ByVal report As Boolean) As frmMain
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         frm.Left = 40
         frm.Top = 30

@@ -4,7 +4,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub Load_ListsEveryForm_AndProposesTheProjectName()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         Assert.Equal({"Customers", "Orders"}, frm.cmbStartForm.Items.Cast(Of Object)().Select(Function(i) CStr(i)))
         Assert.Equal("Sales", frm.txtProject.Text)
@@ -15,7 +14,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub Create_RefusesAMissingOrBadNameAndAMissingStartForm_AndChangesNothing()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         Dim seen As New List(Of String)
         For Each name As String In {" ", "1Sales", "My-App", "Sales"}
@@ -36,7 +34,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub AssemblyRadios_EnableTheDialog_WhichKeepsWhatOKConfirms()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         Assert.False(frm.btnAssemView.Enabled)
         frm.radAss2.Checked = True
@@ -61,7 +58,6 @@ Public Class Step2Tests
     Public Sub Create_KeepsTheAssemblyStringsOnlyWithRadAss2()
         For Each keep As Boolean In {True, False}
             Dim Com As common = NewCom()
-            SampleWork(Com)
             Dim frm As frmMain = ShownStep2(Com)
             frm.radAss2.Checked = keep
             frm.radAss1.Checked = Not keep
@@ -78,7 +74,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub Back_ShowsStep1Again()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         frm.btnPrev.PerformClick()
         Assert.True(frm.IsDisposed)
@@ -89,7 +84,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub VersionItemAndContextMenu_OpenTheVersionDialog()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         Dim frm As frmMain = ShownStep2(Com)
         Dim version As Func(Of Form, String) =
             Function(f As Form) If(TypeOf f Is frmVersion AndAlso f.Visible, CType(f, frmVersion).lblVersion.Text, Nothing)
@@ -105,7 +99,6 @@ Public Class Step2Tests
     <Fact>
     Public Sub End_DeletesTheWorkFiles_AndClosesTheWizard()
         Dim Com As common = NewCom()
-        SampleWork(Com)
         File.WriteAllText(Com.TempPath & "logo.bmp", "")
         Dim frm As frmMain = ShownStep2(Com)
         frm.btnEnd.PerformClick()

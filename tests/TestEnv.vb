@@ -64,8 +64,12 @@ Friend Module TestEnv
         Return folder
     End Function
 
-    ''' <summary>Step 2 as Step 1 opens it, with an engine that answers and Step 1 hidden behind it.</summary>
+    ''' <summary>
+    ''' Step 2 as Step 1 opens it on the sample work (SampleWork), with an engine that answers and
+    ''' Step 1 hidden behind it.
+    ''' </summary>
     Friend Function ShownStep2(ByVal Com As common) As frmMain
+        SampleWork(Com)
         Dim frm As New frmMain
         frm.CommonObj = Com
         frm.Access2VBnetObj = New EngineThatAnswers
