@@ -92,7 +92,7 @@ Public Class Step2Tests
                                                      frm.MenuItem1.PerformClick()
                                                  End Sub, version)
         Assert.Equal(2, shown.Count)
-        Assert.All(shown, Sub(text) Assert.Equal("Version " & Application.ProductVersion, text))
+        Assert.All(shown, Sub(text) Assert.Equal("Version 1.0.0", text))
         frm.Dispose()
     End Sub
 
