@@ -79,8 +79,9 @@ Public Class ConvertFunction
 
             ' The quote flag flips on every double quote. An escaped "" inside a literal flips it
             ' twice, which leaves the state unchanged. After a replacement, this test looks at the
-            ' last inserted character.
-            If Mid(SerchStringBuff, LCount, 1) = """" Then
+            ' last inserted character; an empty replacement at the start leaves LCount at 0 and
+            ' nothing to test.
+            If LCount > 0 AndAlso Mid(SerchStringBuff, LCount, 1) = """" Then
                 If DoubleQuat = True Then
                     DoubleQuat = False
                 Else
@@ -92,11 +93,13 @@ Public Class ConvertFunction
         ReplaceWord = SerchStringBuff
     End Function
     ''' <summary>
-    ''' Multi-line form of ReplaceWord. An apostrophe does not end the scan. It reuses the quote
-    ''' flag to skip the comment text, and a vbCrLf clears the flag so the next line is processed.
+    ''' Multi-line form of ReplaceWord. An apostrophe does not end the scan. It sets a comment flag
+    ''' to skip the comment text, and a vbCrLf clears it and the quote flag so the next line is
+    ''' processed. A line feed before a word and a vbCrLf after it are boundaries too.
     ''' </summary>
     Public Shared Function ReplaceWordALL(ByVal SerchString As String, ByVal TaisyoString As String, ByVal HenkanString As String) As String
         Dim DoubleQuat As Boolean = False
+        Dim CommentLine As Boolean = False
         Dim LCount As Integer
         Dim i_KeyCount As Integer
         Dim SerchStringBuff As String
@@ -108,37 +111,37 @@ Public Class ConvertFunction
         LCount = 1
         SerchStringBuff = SerchString
         While LCount <= i_SerchStringLen
-            ' Setting the flag here makes the rest of the line behave like string content, so
-            ' words in comments are left alone.
+            ' The comment flag leaves words in comments alone, whatever quotes the comment holds.
             If Mid(SerchStringBuff, LCount, 1) = "'" And DoubleQuat = False Then
-                DoubleQuat = True
+                CommentLine = True
             End If
             ' A line break ends any comment, and also any unclosed literal on that line.
             If Mid(SerchStringBuff, LCount, 2) = vbCrLf Then
                 DoubleQuat = False
+                CommentLine = False
             End If
-            If Mid(SerchStringBuff, LCount, iStr_Taisyo_Len) = TaisyoString And DoubleQuat = False Then
+            If Mid(SerchStringBuff, LCount, iStr_Taisyo_Len) = TaisyoString And DoubleQuat = False And CommentLine = False Then
                 If LCount = 1 Then
                     If i_SerchStringLen = LCount + iStr_Taisyo_Len - 1 Then
                         SerchStringBuff = ReplaceWord2(SerchStringBuff, TaisyoString, HenkanString, LCount)
                         i_SerchStringLen = Len(SerchStringBuff)
                         LCount = LCount + Len(HenkanString) - 1
                     Else
-                        If Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) Like WORD_CHAR Or Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) = vbTab Then
+                        If Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) Like WORD_CHAR Or Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) = vbTab Or Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 2) = vbCrLf Then
                             SerchStringBuff = ReplaceWord2(SerchStringBuff, TaisyoString, HenkanString, LCount)
                             i_SerchStringLen = Len(SerchStringBuff)
                             LCount = LCount + Len(HenkanString) - 1
                         End If
                     End If
                 Else
-                    If Mid(SerchStringBuff, LCount - 1, 1) Like WORD_CHAR Or Mid(SerchStringBuff, LCount - 1, 1) = vbTab Then
+                    If Mid(SerchStringBuff, LCount - 1, 1) Like WORD_CHAR Or Mid(SerchStringBuff, LCount - 1, 1) = vbTab Or Mid(SerchStringBuff, LCount - 1, 1) = vbLf Then
                         If i_SerchStringLen = LCount + iStr_Taisyo_Len - 1 Then
                             SerchStringBuff = ReplaceWord2(SerchStringBuff, TaisyoString, HenkanString, LCount)
                             i_SerchStringLen = Len(SerchStringBuff)
                             LCount = LCount + Len(HenkanString) - 1
                         Else
-                            ' In this branch a following vbCrLf also counts as a right boundary,
-                            ' so a word that ends a line is replaced.
+                            ' A following vbCrLf also counts as a right boundary, so a word that
+                            ' ends a line is replaced.
                             If Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) Like WORD_CHAR Or Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 1) = vbTab Or Mid(SerchStringBuff, LCount + iStr_Taisyo_Len, 2) = vbCrLf Then
                                 SerchStringBuff = ReplaceWord2(SerchStringBuff, TaisyoString, HenkanString, LCount)
                                 i_SerchStringLen = Len(SerchStringBuff)
@@ -149,7 +152,7 @@ Public Class ConvertFunction
                 End If
             End If
 
-            If Mid(SerchStringBuff, LCount, 1) = """" Then
+            If LCount > 0 AndAlso Mid(SerchStringBuff, LCount, 1) = """" Then
                 If DoubleQuat = True Then
                     DoubleQuat = False
                 Else

@@ -560,7 +560,7 @@ Public Class FormConvart
                     ' generated form is kept.
                     LoadEventProcString1 += "        'この行はコンバータにより自動生成されています" + vbCrLf
                     LoadEventProcString1 += "        If RecordSourceString = """" Then" + vbCrLf
-                    LoadEventProcString1 += "            Me.RecordSource = """ + FormRecordSouceStringOneRow + """" + vbCrLf
+                    LoadEventProcString1 += "            Me.RecordSource = """ + StringChange(FormRecordSouceStringOneRow) + """" + vbCrLf
                     LoadEventProcString1 += "        End If" + vbCrLf
 
                 End If
@@ -591,15 +591,16 @@ Public Class FormConvart
 
                 Dim IsBackColor As Boolean = True
                 ' GetControlDepth returns the name of the control's container, or an empty string
-                ' for a control placed directly on a section. Top-level controls are queued by
-                ' vSection 0, 1 or 2 for the form, the header panel or the footer panel. Nested
+                ' for a control placed directly on a section; a container missing from the Control
+                ' table counts as none. Top-level controls are queued by vSection 0, 1 or 2 for
+                ' the form, the header panel or the footer panel. Nested
                 ' controls are not queued here; their Controls.Add lines come from GetControlChild
                 ' on the container.
                 Dim strSection As String = Saccess.GetControlDepth(FormNameString, controlNameString)
                 ControlLeft = 0
                 ControlTop = 0
 
-                If strSection = "" Then
+                If strSection = "" OrElse Saccess.GetControl(FormNameString, strSection) Is Nothing Then
                     Select Case Row("vSection")
                         Case 0
                             nomalControlArray.Add("Me." + controlNameString)
@@ -949,7 +950,7 @@ Public Class FormConvart
             End If
             ' Built like the header panel but anchored to the bottom, and it receives the footer
             ' controls queued above.
-            If Not dr("Form_Footer_Height") = 0 Or Not vSectionHeader.Count = 0 Then
+            If Not dr("Form_Footer_Height") = 0 Or Not vSectionFooter.Count = 0 Then
                 FriendWithEvents += "    Friend WithEvents PanelFooter As System.Windows.Forms.Panel " + vbCrLf
                 ControlNewString += "        Me.PanelFooter = New System.Windows.Forms.Panel" + vbCrLf
                 ControlPropertyString += "        '" + vbCrLf
@@ -995,7 +996,7 @@ Public Class FormConvart
             If Not dr("Form_Heder_Height") = 0 Or Not vSectionHeader.Count = 0 Then
                 ControlNewString += "        Me.PanelHeader.SuspendLayout()" + vbCrLf
             End If
-            If Not dr("Form_Footer_Height") = 0 Or Not vSectionHeader.Count = 0 Then
+            If Not dr("Form_Footer_Height") = 0 Or Not vSectionFooter.Count = 0 Then
                 ControlNewString += "        Me.PanelFooter.SuspendLayout()" + vbCrLf
             End If
             ' BeginInit pairs with the EndInit near the end under the same test. The data set name
@@ -1073,7 +1074,7 @@ Public Class FormConvart
             If Not dr("Form_Heder_Height") = 0 Or Not vSectionHeader.Count = 0 Then
                 ControlPropertyString += "        Me.PanelHeader.ResumeLayout(False)" + vbCrLf
             End If
-            If Not dr("Form_Footer_Height") = 0 Or Not vSectionHeader.Count = 0 Then
+            If Not dr("Form_Footer_Height") = 0 Or Not vSectionFooter.Count = 0 Then
                 ControlPropertyString += "        Me.PanelFooter.ResumeLayout(False)" + vbCrLf
             End If
             If Not FormRecordSouceString = "" Then
@@ -1320,7 +1321,7 @@ Public Class FormConvart
     ''' <summary>
     ''' A command button whose Picture property reads "(ビットマップ)" gets an empty text and an image
     ''' from the resources, and IsPicture is set. Any other value uses the Caption as the button
-    ''' text, inserted between quotes as it is.
+    ''' text, made fit for a quoted literal by StringChange.
     ''' </summary>
     Private Sub ButtonProc(ByVal FormNameString As String,
                              ByVal ControlName As String, ByRef ControlPropertyString As String,
@@ -1335,14 +1336,15 @@ Public Class FormConvart
             IsPicture = True
         Else
             CaptionString = Saccess.GetControlProperty(FormNameString, ControlName, "Caption")
-            ControlPropertyString += "        Me." + ControlName + ".Text = """ + CaptionString + """" + vbCrLf
+            ControlPropertyString += "        Me." + ControlName + ".Text = """ + StringChange(CaptionString) + """" + vbCrLf
         End If
     End Sub
     ''' <summary>
     ''' Binds the text box, then maps its border, IME mode, alignment and Enter-key behaviour. The
-    ''' binding is written only for a plain field name: an empty source, "-1" and any source
-    ''' containing "=" are skipped. For example, field CustomerName on data set OrdersDataSet binds
-    ''' Text to Me.OrdersDataSet1 with the member "OrdersDataSet.CustomerName".
+    ''' binding is written only for a plain field name on a bound form: an empty source, "-1", any
+    ''' source containing "=" and an unbound form are skipped. For example, field CustomerName on
+    ''' data set OrdersDataSet binds Text to Me.OrdersDataSet1 with the member
+    ''' "OrdersDataSet.CustomerName".
     ''' </summary>
     Private Sub TextProc(ByVal FormNameString As String,
                              ByVal ControlName As String, ByRef ControlPropertyString As String,
@@ -1357,7 +1359,7 @@ Public Class FormConvart
         Dim ScrollBarsInt As Integer
 
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-        If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+        If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
             Dim ProgramString2 = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
                 ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Text"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1476,7 +1478,7 @@ Public Class FormConvart
         Select Case RowSourceTypeString
             Case "Value List"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     Dim ProgramString2 = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1531,7 +1533,7 @@ Public Class FormConvart
             ' "0;2000" pass 2. The list is bound only when it has items.
             Case "Table/Query"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     Dim ProgramString2 = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1567,7 +1569,7 @@ Public Class FormConvart
             Case "Field List"
                 Dim ArrayStr, ArrayIndex As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     ArrayIndex = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ArrayIndex & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1624,7 +1626,7 @@ Public Class FormConvart
         Select Case RowSourceTypeString
             Case "Value List"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     Dim ProgramString2 = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1677,7 +1679,7 @@ Public Class FormConvart
                 End If
             Case "Table/Query"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     Dim ProgramString2 = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1714,7 +1716,7 @@ Public Class FormConvart
             Case "Field List"
                 Dim ArrayStr, ArrayIndex As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-                If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+                If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     ArrayIndex = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ArrayIndex & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1748,7 +1750,7 @@ Public Class FormConvart
         Dim Saccess As New MDBAccess(Com)
         Dim ControlSourceString As String
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-        If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+        If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
             Dim ProgramString2 = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
                 ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1785,7 +1787,7 @@ Public Class FormConvart
         Dim Saccess As New MDBAccess(Com)
         Dim ControlSourceString As String
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-        If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+        If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
             Dim ProgramString2 = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
                 ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Tag"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1814,7 +1816,7 @@ Public Class FormConvart
         ControlPropertyString += "        Me." & ControlName & ".Appearance = System.Windows.Forms.Appearance.Button" + vbCrLf
 
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
-        If Not ControlSourceString = "" And Not ControlSourceString = "-1" Then
+        If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
             Dim ProgramString2 = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
                 ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
@@ -1842,7 +1844,7 @@ Public Class FormConvart
             ControlPropertyString += "        Me." + ControlName + ".Text = """ + NameString + """" + vbCrLf
 
         Else
-            ControlPropertyString += "        Me." + ControlName + ".Text = """ + CaptionString + """" + vbCrLf
+            ControlPropertyString += "        Me." + ControlName + ".Text = """ + StringChange(CaptionString) + """" + vbCrLf
         End If
 
     End Sub
@@ -1964,6 +1966,7 @@ Public Class FormConvart
         rw.AddResource("temp.bmp", Img)
         'ResXResourceWriterを閉じる
         rw.Close()
+        Img.Dispose()
 
         ArrBmpName = Com.TempPath + "\temp.resx"
 

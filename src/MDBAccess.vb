@@ -190,6 +190,7 @@ Public Class MDBAccess
 
         DBConnecting.Close()
 
+        If DS.Tables.Count = 0 OrElse DS.Tables("TranslateControle").Rows.Count = 0 Then Return ""
         Return DS.Tables("TranslateControle").Rows(0)("NewClassName")
 
     End Function
@@ -218,6 +219,7 @@ Public Class MDBAccess
 
         DBConnecting.Close()
 
+        If DS.Tables.Count = 0 OrElse DS.Tables("Control").Rows.Count = 0 Then Return Nothing
         Return DS.Tables("Control").Rows(0)
 
     End Function
@@ -245,7 +247,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables("ControlType").Rows.Count = 0 Then Return -1
+        If DS.Tables.Count = 0 OrElse DS.Tables("ControlType").Rows.Count = 0 Then Return -1
         Return DS.Tables("ControlType").Rows(0)(0)
 
 
@@ -360,7 +362,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return "-1"
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return "-1"
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -389,7 +391,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return "-1"
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return "-1"
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -419,7 +421,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return ""
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return ""
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -448,7 +450,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return "-1"
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return "-1"
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -477,7 +479,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return ""
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return ""
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -507,7 +509,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return "-1"
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return "-1"
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -536,7 +538,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return "-1"
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return "-1"
         Return DS.Tables(0).Rows(0)("Value")
 
     End Function
@@ -565,7 +567,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return ""
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return ""
         Return DS.Tables(0).Rows(0)("Control_Name")
 
     End Function
@@ -650,10 +652,10 @@ Public Class MDBAccess
             If RecordSouce.Substring(0, 7).ToLower = "select " Then
                 SqlCommandText = RecordSouce
             Else
-                SqlCommandText = "select * from " + RecordSouce + " "
+                SqlCommandText = "select * from [" + RecordSouce + "] "
             End If
         Else
-            SqlCommandText = "select * from " + RecordSouce + " "
+            SqlCommandText = "select * from [" + RecordSouce + "] "
         End If
 
         DBConnecting.ConnectionString = Com.GetConnectionString2
@@ -689,11 +691,11 @@ Public Class MDBAccess
                 SqlCommandText = RecordSouce
                 TableName = dsName
             Else
-                SqlCommandText = "select * from " + RecordSouce + " "
+                SqlCommandText = "select * from [" + RecordSouce + "] "
                 TableName = RecordSouce
             End If
         Else
-            SqlCommandText = "select * from " + RecordSouce + " "
+            SqlCommandText = "select * from [" + RecordSouce + "] "
             TableName = RecordSouce
         End If
 
@@ -737,7 +739,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return ""
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return ""
         Return DS.Tables(0).Rows(0)("Source")
 
     End Function
@@ -909,7 +911,7 @@ Public Class MDBAccess
         End Try
 
         DBConnecting.Close()
-        If DS.Tables(0).Rows.Count = 0 Then Return ""
+        If DS.Tables.Count = 0 OrElse DS.Tables(0).Rows.Count = 0 Then Return ""
         Return DS.Tables(0).Rows(0)("Source")
 
     End Function

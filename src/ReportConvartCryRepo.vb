@@ -113,7 +113,8 @@ Public Class ReportConvartCryRepo
             Dim GroupSortOrderDr As DataRow
             Dim msg As String
 
-            Dim RecordSourceDsName As String
+            ' Without a usable record source the generated Case creates a plain DataSet.
+            Dim RecordSourceDsName As String = "System.Data.DataSet"
             Dim SectionName As String
             Dim GroupCondition As Integer
             Dim GroupCount As Integer
@@ -130,6 +131,8 @@ Public Class ReportConvartCryRepo
 
             Dim GroupCounTable As String
             Dim RecodrSourceTable As String
+            ' Cleared so that a report without a record source gets no table of the report before.
+            RecordTableString = ""
 
             'レポートのレコードソース （クエリ）を設定する。
             RecodrSourceTable = objDBACC.GetReportProperty(ReportNameObj, "-1", "RecordSource")
@@ -142,7 +145,9 @@ Public Class ReportConvartCryRepo
                 ' RecordTableString, passed here, is the value the generated code later assigns to
                 ' the preview form's TableName.
                 RecordSouceString = objDBACC.GetRecordSouceXMLReport(RecodrSourceTable, RecordSourceDsName, RecordTableString)
-                If RecordSouceString <> "" Then
+                If RecordSouceString = "" Then
+                    RecordSourceDsName = "System.Data.DataSet"
+                Else
                     'ラベルレポートのレコードソースを保存
                     Dim ReportTableInfoFile As String
                     Dim XsdFile As String
@@ -246,7 +251,7 @@ CheckEventsEnd:
             ' e.g. OpenReport("Sales", PrintType.acViewPreview, "SalesQuery2", "") would use
             ' "SalesQuery2".
             ReportCodeString = ReportCodeString & "                If Filter = """" Then" + vbCrLf
-            ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = """ & RecodrSourceTable & """" + vbCrLf
+            ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = """ & RecodrSourceTable.Replace("""", """""") & """" + vbCrLf
             ReportCodeString = ReportCodeString & "                Else" + vbCrLf
             ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = Filter" + vbCrLf
             ReportCodeString = ReportCodeString & "                End If" + vbCrLf
@@ -787,10 +792,10 @@ CheckEventsEnd:
                                                 msg1 = GroupNameList(SectionFullName)
                                             End If
 
-                                            ' Every "=" is replaced, so the leading one becomes
-                                            ' the Basic-syntax assignment: "=Sum([Price])" turns
-                                            ' into "formula = Sum([Price])".
-                                            SorceField = SorceField.Replace("=", "formula = ")
+                                            ' The leading "=" becomes the Basic-syntax
+                                            ' assignment: "=Sum([Price])" turns into "formula =
+                                            ' Sum([Price])"; comparisons inside stay as they are.
+                                            SorceField = "formula = " & SorceField.Substring(1)
                                             If ScriptString.IndexOf("[Page") <> 0 Then
                                                 ' Page tokens are replaced before the general
                                                 ' bracket rewrite, else "[Page]" would become a
@@ -1028,9 +1033,9 @@ CheckEventsEnd:
     End Sub
 
     ''' <summary>
-    ''' Appends GroupSourceString as a second argument to SUM and COUNT calls, turning a grand total
-    ''' into a per-group one. With an empty group string, or when no match lies past index 0, the
-    ''' text comes back unchanged.
+    ''' Appends GroupSourceString as a second argument to SUM, COUNT, Avg and Var calls (the last two
+    ''' renamed Average and Variance), turning a grand total into a per-group one. With an empty
+    ''' group string, or when no match lies past index 0, the text comes back unchanged.
     ''' </summary>
     Private Function SetFormula(ByVal ScriptString As String, ByVal GroupSourceString As String) As String
         'SUMやCOUNTにはグループのレベルがひつようなものがある。
@@ -1055,7 +1060,8 @@ CheckEventsEnd:
         If ScriptString.ToUpper.IndexOf("SUM(") > 0 And GroupSourceString <> "" Then
             SumFlg = True
             start = ScriptString.ToUpper.IndexOf("SUM(")
-            For cnt1 = start To ScriptString.Length - 1
+            cnt1 = start
+            While cnt1 < ScriptString.Length
                 If ScriptString.Length > cnt1 + 4 Then
                     If ScriptString.ToUpper.Substring(cnt1, 4) = "SUM(" Then
                         SumFlg = True
@@ -1067,7 +1073,8 @@ CheckEventsEnd:
                     ScriptString = ScriptString.Substring(0, cnt1) & "@@@" & ScriptString.Substring(cnt1)
                     SumFlg = False
                 End If
-            Next
+                cnt1 += 1
+            End While
             ' Example: "formula = Sum({O.P})" with group "{O.C}" becomes "formula = Sum({O.P}@@@)"
             ' and then "formula = Sum({O.P},{O.C})".
             ScriptString = ScriptString.Replace("@@@)", "," & GroupSourceString & ")")
@@ -1078,9 +1085,10 @@ CheckEventsEnd:
         If ScriptString.ToUpper.IndexOf("COUNT(") > 0 And GroupSourceString <> "" Then
             CountFlg = True
             start = ScriptString.ToUpper.IndexOf("COUNT(")
-            For cnt2 = start To ScriptString.Length - 1
-                If ScriptString.Length > cnt2 + 4 Then
-                    If ScriptString.ToUpper.Substring(cnt2, 4) = "COUNT(" Then
+            cnt2 = start
+            While cnt2 < ScriptString.Length
+                If ScriptString.Length > cnt2 + 6 Then
+                    If ScriptString.ToUpper.Substring(cnt2, 6) = "COUNT(" Then
                         CountFlg = True
                     End If
                 End If
@@ -1088,16 +1096,18 @@ CheckEventsEnd:
                     ScriptString = ScriptString.Substring(0, cnt2) & "@@@" & ScriptString.Substring(cnt2)
                     CountFlg = False
                 End If
-            Next
+                cnt2 += 1
+            End While
             ScriptString = ScriptString.Replace("@@@)", "," & GroupSourceString & ")")
         End If
 
-        If ScriptString.ToUpper.IndexOf("Avg(") > 0 And GroupSourceString <> "" Then
+        If ScriptString.ToUpper.IndexOf("AVG(") > 0 And GroupSourceString <> "" Then
             AverageFlg = True
-            start = ScriptString.ToUpper.IndexOf("Avg(")
-            For cnt3 = start To ScriptString.Length - 1
+            start = ScriptString.ToUpper.IndexOf("AVG(")
+            cnt3 = start
+            While cnt3 < ScriptString.Length
                 If ScriptString.Length > cnt3 + 4 Then
-                    If ScriptString.ToUpper.Substring(cnt3, 4) = "Avg(" Then
+                    If ScriptString.ToUpper.Substring(cnt3, 4) = "AVG(" Then
                         AverageFlg = True
                     End If
                 End If
@@ -1105,17 +1115,19 @@ CheckEventsEnd:
                     ScriptString = ScriptString.Substring(0, cnt3) & "@@@" & ScriptString.Substring(cnt3)
                     AverageFlg = False
                 End If
-            Next
-            ScriptString = ScriptString.Replace("Avg(", "Average")
+                cnt3 += 1
+            End While
+            ScriptString = ScriptString.Replace("Avg(", "Average(")
             ScriptString = ScriptString.Replace("@@@)", "," & GroupSourceString & ")")
         End If
 
-        If ScriptString.ToUpper.IndexOf("Var(") > 0 And GroupSourceString <> "" Then
+        If ScriptString.ToUpper.IndexOf("VAR(") > 0 And GroupSourceString <> "" Then
             VarFlg = True
-            start = ScriptString.ToUpper.IndexOf("Var(")
-            For cnt4 = start To ScriptString.Length - 1
+            start = ScriptString.ToUpper.IndexOf("VAR(")
+            cnt4 = start
+            While cnt4 < ScriptString.Length
                 If ScriptString.Length > cnt4 + 4 Then
-                    If ScriptString.ToUpper.Substring(cnt4, 4) = "Var(" Then
+                    If ScriptString.ToUpper.Substring(cnt4, 4) = "VAR(" Then
                         VarFlg = True
                     End If
                 End If
@@ -1123,8 +1135,9 @@ CheckEventsEnd:
                     ScriptString = ScriptString.Substring(0, cnt4) & "@@@" & ScriptString.Substring(cnt4)
                     VarFlg = False
                 End If
-            Next
-            ScriptString = ScriptString.Replace("Var(", "Variance")
+                cnt4 += 1
+            End While
+            ScriptString = ScriptString.Replace("Var(", "Variance(")
             ScriptString = ScriptString.Replace("@@@)", "," & GroupSourceString & ")")
         End If
         Return ScriptString

@@ -159,9 +159,16 @@ Partial Module ZZPrint
                         ChDir(ChgBuf)
                     End If
                     ' 起動
-                    Call ExecAcsToVBNet(CN, OutDirName, ExecStat)
-                    ' This also runs when ExecAcsToVBNet returns early after its error message.
-                    ChDir(CurPathSave)
+                    Try
+                        Call ExecAcsToVBNet(CN, OutDirName, ExecStat)
+                    Catch
+                        FileClose(ProjectListFileNum)
+                        Throw
+                    Finally
+                        ' This also runs when ExecAcsToVBNet returns early after its error
+                        ' message, or throws.
+                        ChDir(CurPathSave)
+                    End Try
             End Select
         End While
         FileClose(ProjectListFileNum)
@@ -416,13 +423,13 @@ Partial Module ZZPrint
         '7.メイン処理（コンバート）の実行
         Dim fBar As New frmProgBar
         ' Shown modelessly so CreateMain can update it during the conversion; afterwards it is
-        ' hidden, not closed.
+        ' closed.
         fBar.Show()
         Dim FormConv As Obledor.FormConvart
         FormConv = New Obledor.FormConvart(Com)
 
         Call FormConv.CreateMain(fBar)
-        fBar.Hide()
+        fBar.Close()
 
         '8.プロジェクトコピー終了時のMDBの変更点
         System.IO.File.Copy(Com.MDBTargetFile, Com.OutputPath & FN_DIRECTORY & sMdbNameValue & "." & FN_MDB, True)

@@ -107,8 +107,9 @@ Public Class VBSourceDetail
         ' Quote state is tracked per call, so an unmatched quote keeps the rest of this line
         ' inside one word but never carries over to another line.
         InText = False
-        ' Cleared so that a line without a comment has no leftover comment spacing.
+        ' Cleared so that a line without a comment has no leftover comment or comment spacing.
         PreCommentSpaceString = ""
+        CommentString = ""
 
         SourceDetailLength = Len(SourceDetail)
         i = 1

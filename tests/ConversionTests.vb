@@ -57,6 +57,18 @@ Public Class ConversionTests
     End Sub
 
     <Fact>
+    Public Sub Create_WithoutSourceChange_BindsNothing_AndPlacesAControlWhoseContainerIsMissing()
+        Dim Com As common = NewCom()
+        Dim frm As frmMain = Converted(Com, False)
+        frm.chkSourceChange.Checked = False
+        RunSql(Com.MDBFile.Replace("\", "/"), "INSERT INTO ControlDepth VALUES ('Orders', 'fraGone', 'lblInfo')")
+        Assert.Empty(Messages(Sub() frm.btnCreate.PerformClick()))
+        Assert.DoesNotContain("DataBindings", File.ReadAllText(Path.Combine(Com.OutputPath, "Customers.vb")))
+        Assert.Contains("Me.Controls.Add(Me.lblInfo)", File.ReadAllText(Path.Combine(Com.OutputPath, "Orders.vb")))
+        CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub Create_WithAReport_StopsAtTheReportRuntimesLicence()
         Dim Com As common = NewCom()
         Dim frm As frmMain = Converted(Com, True)

@@ -46,6 +46,23 @@ Public Class MDBAccessTests
     End Sub
 
     <Fact>
+    Public Sub GetTranslateControleAndGetControl_AnswerAMissingRow()
+        Dim db As MDBAccess = Access("INSERT INTO Control (Form_Name, Control_Name, ControlType) VALUES ('F', 'fraD', 107)")
+        Assert.Equal("System.Windows.Forms.RadioButton", db.GetTranslateControle("105", "0"))
+        Assert.Equal("", db.GetTranslateControle("999", "0"))
+        Assert.Equal(107L, db.GetControl("F", "fraD")("ControlType"))
+        Assert.Null(db.GetControl("F", "fraX"))
+    End Sub
+
+    <Fact>
+    Public Sub GetRecordSouceXML_ReadsATableWhoseNameHasSpaces()
+        Dim Com As common = NewCom()
+        Com.MDBTargetFile = Path.Combine(ScratchFolder(), "Sales.mdb")
+        RunSql(Com.MDBTargetFile, "CREATE TABLE [Order Details] (ID INTEGER, Qty INTEGER)")
+        Assert.Contains("Qty", New MDBAccess(Com).GetRecordSouceXML("Order Details", "OrdersDataSet"))
+    End Sub
+
+    <Fact>
     Public Sub GetControlChild_OrdersByPageThenSortNoDescending()
         Dim db As MDBAccess = Access("INSERT INTO Control (Form_Name, Control_Name, ControlType, PageIndex) VALUES " &
             "('F', 'tab', 123, 0), ('F', 'chkP1', 106, 1), ('F', 'lblP0', 100, 0), ('F', 'txtP0', 109, 0), ('F', 'linP0', 102, 0);" &

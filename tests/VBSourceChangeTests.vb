@@ -46,4 +46,12 @@ Public Class VBSourceChangeTests
         Assert.Equal("", change.LoadEventProc2)
     End Sub
 
+    <Fact>
+    Public Sub SourceLine_RebuiltAfterANewText_KeepsNoEarlierComment()
+        Dim line As New VBSourceDetail("x = 1 ' note")
+        line.NewSource = "y = 2"
+        line.CreateSourceString()
+        Assert.Equal("y = 2", line.NewSource)
+    End Sub
+
 End Class
