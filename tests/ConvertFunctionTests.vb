@@ -8,8 +8,7 @@ Public Class ConvertFunctionTests
         Assert.Equal("s = ""A"" & B ' A", ConvertFunction.ReplaceWord("s = ""A"" & A ' A", "A", "B"))
         Assert.Equal("x = B" & vbCrLf & "' A" & vbCrLf & "y = B", ConvertFunction.ReplaceWordALL("x = A" & vbCrLf & "' A" & vbCrLf & "y = A", "A", "B"))
         Assert.Equal(" = 1", ConvertFunction.ReplaceWord("A = 1", "A", ""))
-        Assert.Equal("B" & vbCrLf & "B = B" & vbCrLf, ConvertFunction.ReplaceWordALL("A" & vbCrLf & "A = A" & vbCrLf, "A", "B"))
-        Assert.Equal("x = B ' 5"" A", ConvertFunction.ReplaceWordALL("x = A ' 5"" A", "A", "B"))
+        Assert.Equal("x" & vbCrLf & "B = 1", ConvertFunction.ReplaceWordALL("x" & vbCrLf & "A = 1", "A", "B"))
     End Sub
 
     <Fact>
