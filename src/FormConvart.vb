@@ -600,7 +600,8 @@ Public Class FormConvart
                 ControlLeft = 0
                 ControlTop = 0
 
-                If strSection = "" OrElse Saccess.GetControl(FormNameString, strSection) Is Nothing Then
+                If strSection <> "" Then DrCH = Saccess.GetControl(FormNameString, strSection)
+                If strSection = "" OrElse DrCH Is Nothing Then
                     Select Case Row("vSection")
                         Case 0
                             nomalControlArray.Add("Me." + controlNameString)
@@ -613,7 +614,6 @@ Public Class FormConvart
                     ' The container's position in pixels is saved so that the child's location
                     ' below becomes relative to it. For example, a container Left of 1500 and a
                     ' child Left of 2250 twips give 150 - 100 = 50 pixels.
-                    DrCH = Saccess.GetControl(FormNameString, strSection)
                     ControlLeft = TwipToPixcel(DrCH("Left"))
                     ControlTop = TwipToPixcel(DrCH("Top"))
                     ' For a container of type 107 the saved offset is lowered by 8, which places

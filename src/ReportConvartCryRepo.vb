@@ -113,8 +113,7 @@ Public Class ReportConvartCryRepo
             Dim GroupSortOrderDr As DataRow
             Dim msg As String
 
-            ' Without a usable record source the generated Case creates a plain DataSet.
-            Dim RecordSourceDsName As String = "System.Data.DataSet"
+            Dim RecordSourceDsName As String
             Dim SectionName As String
             Dim GroupCondition As Integer
             Dim GroupCount As Integer
@@ -131,7 +130,9 @@ Public Class ReportConvartCryRepo
 
             Dim GroupCounTable As String
             Dim RecodrSourceTable As String
-            ' Cleared so that a report without a record source gets no table of the report before.
+            ' Cleared so that a report without a usable record source gets no schema or table of
+            ' the report before, and its Case creates a plain DataSet.
+            RecordSouceString = ""
             RecordTableString = ""
 
             'レポートのレコードソース （クエリ）を設定する。
@@ -145,9 +146,7 @@ Public Class ReportConvartCryRepo
                 ' RecordTableString, passed here, is the value the generated code later assigns to
                 ' the preview form's TableName.
                 RecordSouceString = objDBACC.GetRecordSouceXMLReport(RecodrSourceTable, RecordSourceDsName, RecordTableString)
-                If RecordSouceString = "" Then
-                    RecordSourceDsName = "System.Data.DataSet"
-                Else
+                If RecordSouceString <> "" Then
                     'ラベルレポートのレコードソースを保存
                     Dim ReportTableInfoFile As String
                     Dim XsdFile As String
@@ -239,7 +238,7 @@ CheckEventsEnd:
             ' it creates are named after the report and the dataset built above.
             ReportCodeString = ReportCodeString & "            Case """ & ReportNameObj & """" + vbCrLf
             ReportCodeString = ReportCodeString & "                Dim rpt As New " & ReportNameObj & vbCrLf
-            ReportCodeString = ReportCodeString & "                Dim ds As New " & RecordSourceDsName & vbCrLf
+            ReportCodeString = ReportCodeString & "                Dim ds As New " & If(RecordSouceString = "", "System.Data.DataSet", RecordSourceDsName) & vbCrLf
             ReportCodeString = ReportCodeString & "                frmPreview.TargetDataSet = ds" + vbCrLf
             ReportCodeString = ReportCodeString & "                frmPreview.Report = rpt" + vbCrLf
             ' The table name is written into the generated code as a quoted string literal.
