@@ -17,12 +17,10 @@ Public Class ConvertFunction
     Public Shared Function ReplaceWord(ByVal SerchString As String, ByVal TaisyoString As String, ByVal HenkanString As String) As String
         Dim DoubleQuat As Boolean = False
         Dim LCount As Integer
-        Dim i_KeyCount As Integer
         Dim SerchStringBuff As String
         '以下を追加
         Dim iStr_Taisyo_Len As Integer = Len(TaisyoString)
 
-        i_KeyCount = 0
         Dim i_SerchStringLen As Integer = Len(SerchString)
         LCount = 1
         SerchStringBuff = SerchString
@@ -32,7 +30,6 @@ Public Class ConvertFunction
             ' An apostrophe outside a string starts a comment, so nothing after it is ever
             ' replaced.
             If Mid(SerchStringBuff, LCount, 1) = "'" And DoubleQuat = False Then
-                i_KeyCount = 0
                 Exit While
             End If
 
@@ -101,12 +98,10 @@ Public Class ConvertFunction
         Dim DoubleQuat As Boolean = False
         Dim CommentLine As Boolean = False
         Dim LCount As Integer
-        Dim i_KeyCount As Integer
         Dim SerchStringBuff As String
         '以下を追加
         Dim iStr_Taisyo_Len As Integer = Len(TaisyoString)
 
-        i_KeyCount = 0
         Dim i_SerchStringLen As Integer = Len(SerchString)
         LCount = 1
         SerchStringBuff = SerchString

@@ -430,7 +430,6 @@ Public Class FormConvart
         Dim ProgramString As String
         Dim WriteStreamWriter As StreamWriter
 
-        Dim strDataBase As String
         Dim ProcessPgm As Process
         Dim intCounter As Integer
 
@@ -506,12 +505,11 @@ Public Class FormConvart
                     ' /l:VB after the schema, so the VB data set class lands next to the .xsd that CreateVBPJ
                     ' lists. The quotes around the schema path keep spaces in OutputPath from
                     ' splitting the argument.
-                    strDataBase = Com.SDKPath
                     Dim psi As New System.Diagnostics.ProcessStartInfo()
 
                     psi.WorkingDirectory = Com.OutputPath
                     psi.WindowStyle = ProcessWindowStyle.Minimized
-                    psi.FileName = strDataBase + "\xsd.exe"
+                    psi.FileName = Com.SDKPath + "\xsd.exe"
                     psi.Arguments = """" + XsdFileString + """ /d /l:VB"
                     ProcessPgm = Process.Start(psi)
 
@@ -1992,9 +1990,7 @@ Public Class FormConvart
     ''' toward zero.
     ''' </summary>
     Private Function TwipToPixcel(ByVal Twip As Integer) As Integer
-        Dim rtn As Integer
-        rtn = Twip \ 15
-        Return rtn
+        Return Twip \ 15
     End Function
     ''' <summary>
     ''' Unpacks a color stored with red in the low byte; for example, 16744512 gives R 64, G 128 and

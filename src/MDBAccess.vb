@@ -579,7 +579,6 @@ Public Class MDBAccess
         Dim DBDataAdapter As New OleDbDataAdapter
         Dim DS As New DataSet
         Dim i As Integer
-        Dim AD As New ArrayList
         Dim ds2 As String
 
         DBConnecting.ConnectionString = Com.GetConnectionString

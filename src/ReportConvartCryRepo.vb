@@ -58,16 +58,10 @@ Public Class ReportConvartCryRepo
         crxApplication.SetLicenseKeycode("YOUR-LICENSE-KEYCODE")
         Dim crxReport As CRAXDRT.Report
         Ret = False
-        Dim ReportSourceArray As New ArrayList
-        Dim RecordSourceArray As New ArrayList
-        Dim RecordTableArray As New ArrayList
         Dim RecordSouceString As String
         Dim RecordTableString As String
-        Dim ReportName As String
         Dim ReportList As DataRow
         Dim i As Integer
-        'レポートを取り出し
-        Dim SectionArray As New ArrayList
         '印刷出力用コードの作成
         ReportCodeString = ReportCodeString & "    'レポートの表示" + vbCrLf
         ' The generated enum gets acViewPreview = 0 and acViewNormal = 1 by VB's default
@@ -107,14 +101,11 @@ Public Class ReportConvartCryRepo
             Dim SectionDs As System.Data.DataTable
 
             Dim GroupField As String
-            Dim GroupSource As String
-            Dim GroupOrder As String
             Dim GroupSortOrder As Integer
             Dim GroupSortOrderDr As DataRow
             Dim msg As String
 
             Dim RecordSourceDsName As String
-            Dim SectionName As String
             Dim GroupCondition As Integer
             Dim GroupCount As Integer
 
@@ -128,7 +119,6 @@ Public Class ReportConvartCryRepo
             msg = "レポート " & ReportNameObj & "を処理しています。"
             setPgBar(msg)
 
-            Dim GroupCounTable As String
             Dim RecodrSourceTable As String
             ' Cleared so that a report without a usable record source gets no schema or table of
             ' the report before, and its Case creates a plain DataSet.
@@ -149,12 +139,9 @@ Public Class ReportConvartCryRepo
                 If RecordSouceString <> "" Then
                     'ラベルレポートのレコードソースを保存
                     Dim ReportTableInfoFile As String
-                    Dim XsdFile As String
                     Dim sw As StreamWriter
                     'xsdファイル作成
                     ReportTableInfoFile = Com.OutputPath & "\" & RecordSourceDsName & ".xsd"
-                    'xsdファイル作成
-                    XsdFile = ReportTableInfoFile
                     ' The schema file is overwritten (append False) and named after the dataset,
                     ' so xsd.exe produces a class of the same name in OutputPath.
                     sw = New  _
@@ -174,25 +161,20 @@ Public Class ReportConvartCryRepo
                         System.Windows.Forms.Application.DoEvents()
                     Next
 
-                    Dim xsdc As String
-                    Dim SDKPath As String
                     Dim p As Process
                     Dim p2 As Process
                     Dim si As ProcessStartInfo
-                    Dim exeInfo As FileInfo
                     Dim btn As Integer
 
-                    SDKPath = Com.SDKPath
                     si = New ProcessStartInfo
-                    exeInfo = New FileInfo(Assembly.GetExecutingAssembly().Location)
                     ' Running in OutputPath makes xsd.exe write its generated VB file beside the
                     ' schema.
                     si.WorkingDirectory = Com.OutputPath
                     si.WindowStyle = ProcessWindowStyle.Minimized
-                    si.FileName = SDKPath & "\xsd.exe"
+                    si.FileName = Com.SDKPath & "\xsd.exe"
                     ' The schema comes first; /d asks xsd.exe for a typed DataSet and /l:VB for Visual Basic; the path is
                     ' quoted so folders containing spaces still work.
-                    si.Arguments = """" & XsdFile & """ /d /l:VB"
+                    si.Arguments = """" & ReportTableInfoFile & """ /d /l:VB"
                     p = Process.Start(si)
 
                     ' WaitForExit returns False when xsd.exe is still running after 60 seconds,
@@ -400,7 +382,6 @@ CheckEventsEnd:
             Dim ForeColor As Integer
             Dim FontSize As String
             Dim intFontSize As Integer
-            Dim fsyle As Integer
             Dim BorderColor As Integer
             Dim BorderStyle As Integer
             Dim BorderWidth As Decimal
@@ -409,7 +390,6 @@ CheckEventsEnd:
             Dim Width As Integer
             Dim Left As Integer
             Dim Top As Integer
-            Dim DefDecimalPlaces As Integer = 2
             Dim DecimalPlaces As Integer = 2
             Dim FontName As String
             Dim FontBold As String
@@ -421,49 +401,30 @@ CheckEventsEnd:
             Dim ColumnDr As DataRow
             Dim strCaption As String
             Dim sctp As CRAXDRT.TextObject
-            Dim ctlp As CRAXDRT.TextObject
-            Dim strLineColor As Integer
-            Dim strLineStyle As Integer
             Dim strBackStyle As Integer
-            Dim strBackColor As Integer
             Dim strBackColorStyle As Integer
             Dim BitMapStr As String
             Dim OleObject As CRAXDRT.OleObject
             Dim boxo As CRAXDRT.BoxObject
             Dim lineo As CRAXDRT.LineObject
-            Dim Result As DialogResult
-            Dim UnitPixcel As Integer
             Dim ScriptString As String
-            Dim GroupField2 As String
             Dim fieldo As CRAXDRT.FieldObject
             Dim GB As String
-            Dim GC As Integer
             Dim GL As Integer
-            Dim GeneralAlign As Integer
             Dim fldf As CRAXDRT.FormulaFieldDefinition
             Dim FeildObj As CRAXDRT.FieldObject
             Dim FieldObj As CRAXDRT.FieldObject
             Dim filed As String
             Dim GC1 As Integer
             Dim GC2 As Integer
-            Dim GC3 As Integer
-            Dim GC4 As Integer
-            Dim GC5 As Integer
             Dim FieldObjString As String
 
             'コントロールをクローンする。コントロールは必ず伝わる
             ColumnDS = objDBACC.GetReportControlList(ReportNameObj)
 
             Dim GroupHegerCode As Int32
-            Dim FeildNameType As String
-            Dim FeildNameObj As String
-            Dim FeildNameTypeString As String
-            Dim GroupField3 As String
 
             GroupField = ""
-            GroupField2 = ""
-            FeildNameObj = ""
-            FeildNameTypeString = ""
             ' One pass per Access control: pick its Crystal section, read colours, font, position
             ' and size, then add a text, picture, box, line, special or field object depending on
             ' the control type.
@@ -686,7 +647,6 @@ CheckEventsEnd:
                             If BorderWidth = 0 Then
                                 BorderWidth = 0.5
                             End If
-                            UnitPixcel = 0
                             ' For a horizontal line wider than 1, Top is raised by half the
                             ' thickness so the line is centred on the Access position: width 3
                             ' gives thickness 60 and Top moves up 30.
@@ -1042,7 +1002,6 @@ CheckEventsEnd:
         Dim cnt2 As Integer
         Dim cnt3 As Integer
         Dim cnt4 As Integer
-        Dim i As Integer
 
         Dim SumFlg As Boolean
         Dim CountFlg As Boolean
@@ -1050,8 +1009,6 @@ CheckEventsEnd:
         Dim VarFlg As Boolean
 
 
-        Dim GroupField As String
-        Dim RecordSourceDsName As String
         Dim start As Integer
 
         ' The match must lie past index 0, which holds for text starting "formula = "; the scan
