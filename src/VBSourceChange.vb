@@ -243,7 +243,7 @@ Public Class VBSourceChange
             If Not blnProc Then
                 For j = 0 To ExchangeBeforeArray.Count - 1
                     If InStrX2(SourceDetailObj.NewSource, ExchangeBeforeArray.Item(j)) <> 0 Then
-                        SourceCollection.Detail(i).NewSource = ReplaceWord(SourceDetailObj.NewSource, ExchangeBeforeArray.Item(j), ExchangeAfterArray.Item((j)))
+                        SourceCollection.Detail(i).NewSource = ReplaceWord(SourceDetailObj.NewSource, ExchangeBeforeArray.Item(j), ExchangeAfterArray.Item(j))
                     End If
                 Next
             End If
@@ -622,7 +622,7 @@ Public Class VBSourceChange
                 MyString5 = "acWindowNormal"
                 MyString3 = """"""
                 If VBSourceDetailObj.WordArray.Length > StartPos + 2 Then
-                    MyString1 = (VBSourceDetailObj.WordArray(StartPos + 2))
+                    MyString1 = VBSourceDetailObj.WordArray(StartPos + 2)
                     ' When the argument list opens with "(", the form name is the word after it.
                     If (MyString1 = "(") Then
                         Try
@@ -676,7 +676,7 @@ Public Class VBSourceChange
                 MyString10 = """"""
                 MyString9 = """"""
                 If VBSourceDetailObj.WordArray.Length > StartPos + 2 Then
-                    MyString1 = (VBSourceDetailObj.WordArray(StartPos + 2))
+                    MyString1 = VBSourceDetailObj.WordArray(StartPos + 2)
                     j = 0
                     For i = StartPos + 3 To UBound(VBSourceDetailObj.WordArray)
                         MyString6 = ""
@@ -719,8 +719,8 @@ Public Class VBSourceChange
                 ' The object type is read at StartPos + 2 and the name at StartPos + 4. Only
                 ' acForm emits CloseForm; other types are just commented out.
                 If VBSourceDetailObj.WordArray.Length > StartPos + 4 Then
-                    MyString4 = (VBSourceDetailObj.WordArray(StartPos + 2))
-                    MyString2 = (VBSourceDetailObj.WordArray(StartPos + 4))
+                    MyString4 = VBSourceDetailObj.WordArray(StartPos + 2)
+                    MyString2 = VBSourceDetailObj.WordArray(StartPos + 4)
                     VBSourceDetailObj.NewSource = CommentOut(VBSourceDetailObj.OldSource)
                     VBSourceDetailObj.NewSource &= vbCrLf
                     If MyString4 = "acForm" Then

@@ -144,9 +144,9 @@ Partial Module ZZPrint
                     ' ColParam(2) of "0" turns source change on and any other value turns it off.
                     ' ColParam(4) of "0" turns assembly info off. Val gives 0 for a non-numeric
                     ' report field.
-                    ExecStat.IsSourceChange = CBool(IIf(ColParam(2) = "0", True, False)) 'リビジョン情報
+                    ExecStat.IsSourceChange = ColParam(2) = "0" 'リビジョン情報
                     ExecStat.ReportType = CInt(Val(ColParam(3))) 'ﾘﾎﾟｰﾄ
-                    ExecStat.AssmInfo = CBool(IIf(ColParam(4) = "0", False, True)) 'アセンブリ情報
+                    ExecStat.AssmInfo = ColParam(4) <> "0" 'アセンブリ情報
                 Case Else
                     Dim CN As String
                     Dim ChgBuf As String
@@ -289,7 +289,7 @@ Partial Module ZZPrint
 #Region "自動実行ボタンのチェック"
     Public Function IsAutoExecBtn() As Boolean
         ' A missing entry or missing file reads as an empty string, so this returns False.
-        IsAutoExecBtn = CBool(IIf(iGetHdIniFile("AUTOEXEC_BTN") = "1", True, False))
+        IsAutoExecBtn = iGetHdIniFile("AUTOEXEC_BTN") = "1"
     End Function
 
 #End Region
