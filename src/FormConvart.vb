@@ -601,11 +601,11 @@ Public Class FormConvart
                 If strSection <> "" Then DrCH = Saccess.GetControl(FormNameString, strSection)
                 If strSection = "" OrElse DrCH Is Nothing Then
                     Select Case Row("vSection")
-                        Case 0
+                        Case common.ReportSection.Detail
                             nomalControlArray.Add("Me." + controlNameString)
-                        Case 1
+                        Case common.ReportSection.FormHeder
                             vSectionHeader.Add("Me." + controlNameString)
-                        Case 2
+                        Case common.ReportSection.FormFooter
                             vSectionFooter.Add("Me." + controlNameString)
                     End Select
                 Else
@@ -619,10 +619,10 @@ Public Class FormConvart
                     ' 105 in the controlDs row, and its class name is looked up again. The
                     ' declaration, sizing and type-specific steps below therefore all treat it as
                     ' 105.
-                    If DrCH("ControlType") = 107 Then
+                    If DrCH("ControlType") = Reports.clsConst.CREATE_TYPE.acFrame Then
                         ControlTop -= 8
-                        If Row("ControlType") = 106 Then
-                            Row("ControlType") = 105
+                        If Row("ControlType") = Reports.clsConst.CREATE_TYPE.acCheckBox Then
+                            Row("ControlType") = Reports.clsConst.CREATE_TYPE.acOptionButton
                             Row("NewClassName") = Saccess.GetTranslateControle("105", Type)
                         End If
                     End If
@@ -670,11 +670,11 @@ Public Class FormConvart
                 Else
                     ' With no explicit color, type 104 gets the system control color and type 107
                     ' gets Transparent; other types keep their class default.
-                    If Row("ControlType") = 104 Then
+                    If Row("ControlType") = Reports.clsConst.CREATE_TYPE.acCommandButton Then
                         ControlPropertyString += "        Me." + controlNameString + ".BackColor = System.Drawing.SystemColors.Control" + vbCrLf
                     End If
 
-                    If Row("ControlType") = 107 Then
+                    If Row("ControlType") = Reports.clsConst.CREATE_TYPE.acFrame Then
                         ControlPropertyString += "        Me." + controlNameString + ".BackColor = System.Drawing.Color.Transparent" + vbCrLf
                     End If
 
@@ -745,7 +745,7 @@ Public Class FormConvart
                 ' header height is added before converting. For example, Top 300 with a 720-twip
                 ' header gives (300 + 720)\15 = 68. Header, footer and nested controls keep
                 ' coordinates relative to their panel or container.
-                If (Row("vSection") = 0 And strSection = "") Then
+                If (Row("vSection") = common.ReportSection.Detail And strSection = "") Then
                     ControlTop = TwipToPixcel(Row("Top") + dr("Form_Heder_Height"))
                 Else
                     ControlTop = TwipToPixcel(Row("Top")) - ControlTop
@@ -753,9 +753,9 @@ Public Class FormConvart
                 ControlLeft = TwipToPixcel(Row("Left")) - ControlLeft
                 ' Types 105 and 107 are raised by 2 and 8 pixels after the offset is applied.
                 Select Case Row("ControlType")
-                    Case 105
+                    Case Reports.clsConst.CREATE_TYPE.acOptionButton
                         ControlTop -= 2
-                    Case 107
+                    Case Reports.clsConst.CREATE_TYPE.acFrame
                         ControlTop -= 8
                 End Select
                 ' Location and Name are written before Size and the type-specific lines. Property

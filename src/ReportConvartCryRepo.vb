@@ -182,12 +182,12 @@ Public Class ReportConvartCryRepo
                     ' to record the dataset name.
                     If p.WaitForExit(60000) = False Then
                         btn = MsgBox("データセット情報の作成に失敗しました。" & vbCrLf & _
-                        "このエラーは処理タイミングにより発生することがあります。リトライしますか？", 18, "Access変換ウイザード")
+                        "このエラーは処理タイミングにより発生することがあります。リトライしますか？", MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical, "Access変換ウイザード")
                         ' Retry asks the user to close any lingering command prompt, then starts
                         ' xsd.exe again with the same settings and waits another 60 seconds; a
                         ' second timeout shows a message and End terminates the whole application.
                         If btn = MsgBoxResult.Retry Then
-                            MsgBox("Dosコマンドプロンプトがタスクにある場合、終了させてください。", 64, "Access変換ウイザード")
+                            MsgBox("Dosコマンドプロンプトがタスクにある場合、終了させてください。", MsgBoxStyle.Information, "Access変換ウイザード")
                             p2 = Process.Start(si)
                             If p2.WaitForExit(60000) = False Then
                                 MsgBox("データセット情報の作成に失敗しました。処理を終了します。")
@@ -206,7 +206,7 @@ Public Class ReportConvartCryRepo
                         End If
                         ' Reached only after Abort: the user is told processing stops, and End
                         ' terminates the application without returning to the caller.
-                        MsgBox("処理を終了します。", 48, "Access変換ウイザード")
+                        MsgBox("処理を終了します。", MsgBoxStyle.Exclamation, "Access変換ウイザード")
                         End
                     End If
 CheckEventsEnd:
@@ -273,14 +273,14 @@ CheckEventsEnd:
             crxReport.Sections("RF").Height = ReportList("Report_Footer_Height")
 
             '' レポートの各セクション属性を設定
-            SetSectionInfo(objDBACC, crxReport, "D", ReportNameObj, 0)
+            SetSectionInfo(objDBACC, crxReport, "D", ReportNameObj, ReportSection.Detail)
             ' The last argument is the Access section number: 0 detail, 1 report header, 2 report
             ' footer, 3 page header, 4 page footer. Group sections continue from 5 in the loop
             ' below.
-            SetSectionInfo(objDBACC, crxReport, "RH", ReportNameObj, 1)
-            SetSectionInfo(objDBACC, crxReport, "RF", ReportNameObj, 2)
-            SetSectionInfo(objDBACC, crxReport, "PH", ReportNameObj, 3)
-            SetSectionInfo(objDBACC, crxReport, "PF", ReportNameObj, 4)
+            SetSectionInfo(objDBACC, crxReport, "RH", ReportNameObj, ReportSection.FormHeder)
+            SetSectionInfo(objDBACC, crxReport, "RF", ReportNameObj, ReportSection.FormFooter)
+            SetSectionInfo(objDBACC, crxReport, "PH", ReportNameObj, ReportSection.PageHeder)
+            SetSectionInfo(objDBACC, crxReport, "PF", ReportNameObj, ReportSection.PageFooter)
 
             ' cnt counts group headers and footers that are actually shown, so hidden ones take no
             ' Access section number.

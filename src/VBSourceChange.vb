@@ -1,3 +1,4 @@
+Imports Obledor.Reports.clsConst
 ''' <summary>
 ''' Holds one form's module code and rewrites it in Translate. Translate appends the rewritten lines
 ''' to LoadEventProc2 and UserSource. PrivateDim and LoadEventProc1 pass through the properties
@@ -415,11 +416,11 @@ Public Class VBSourceChange
                             ' Types 100, 101 and 109 get .Text, 105 and 106 get .Checked, 107 gets
                             ' .Tag, and other types get nothing.
                             Select Case objDBAcc.GetControlType(FormName, ControlName)
-                                Case 100, 101, 109
+                                Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acTextBox
                                     VBSourceDetailObj.WordArray(i) += ".Text"
-                                Case 105, 106
+                                Case CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox
                                     VBSourceDetailObj.WordArray(i) += ".Checked"
-                                Case 107
+                                Case CREATE_TYPE.acFrame
                                     VBSourceDetailObj.WordArray(i) += ".Tag"
                             End Select
                         End If
@@ -458,18 +459,18 @@ Public Class VBSourceChange
                             If ConSour = "-1" Or ConSour.Substring(0, 1) = "=" Then
                                 VBSourceDetailObj.WordArray(i) = VBSourceDetailObj.WordArray(i).Replace("!", ".")
                                 Select Case ConType
-                                    Case 100, 101, 109
+                                    Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acTextBox
                                         VBSourceDetailObj.WordArray(i) += ".Text"
-                                    Case 105, 106
+                                    Case CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox
                                         VBSourceDetailObj.WordArray(i) += ".Checked"
-                                    Case 107
+                                    Case CREATE_TYPE.acFrame
                                         VBSourceDetailObj.WordArray(i) += ".Tag"
                                 End Select
                             Else
                                 ' Bound example: "Me!txtA" bound to CustName, of type 100, becomes
                                 ' CurrentRow("CustName"), replacing the whole word including Me!.
                                 Select Case ConType
-                                    Case 100, 101, 105, 106, 107, 109
+                                    Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox, CREATE_TYPE.acFrame, CREATE_TYPE.acTextBox
                                         VBSourceDetailObj.WordArray(i) = "CurrentRow(""" & ConSour & """)"
                                     Case Else
                                         VBSourceDetailObj.WordArray(i) = VBSourceDetailObj.WordArray(i).Replace("!", ".")
@@ -486,16 +487,16 @@ Public Class VBSourceChange
                         If ConSour = "-1" Or ConSour.Substring(0, 1) = "=" Then
                             VBSourceDetailObj.WordArray(i) = VBSourceDetailObj.WordArray(i).Replace("!", ".")
                             Select Case ConType
-                                Case 100, 101, 109
+                                Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acTextBox
                                     VBSourceDetailObj.WordArray(i) += ".Text"
-                                Case 105, 106
+                                Case CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox
                                     VBSourceDetailObj.WordArray(i) += ".Checked"
-                                Case 107
+                                Case CREATE_TYPE.acFrame
                                     VBSourceDetailObj.WordArray(i) += ".Tag"
                             End Select
                         Else
                             Select Case ConType
-                                Case 100, 101, 105, 106, 107, 109
+                                Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox, CREATE_TYPE.acFrame, CREATE_TYPE.acTextBox
                                     VBSourceDetailObj.WordArray(i) = "CurrentRow(""" & ConSour & """)"
                                 Case Else
                                     VBSourceDetailObj.WordArray(i) = VBSourceDetailObj.WordArray(i).Replace("!", ".")
@@ -539,18 +540,18 @@ Public Class VBSourceChange
                             If ConSour = "-1" Or ConSour.Substring(0, 1) = "=" Then
                                 Dim wk As String = VBSourceDetailObj.WordArray(i).Replace("!", ".")
                                 Select Case ConType
-                                    Case 100, 101, 109
+                                    Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acTextBox
                                         wk += ".Text"
-                                    Case 105, 106
+                                    Case CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox
                                         wk += ".Checked"
-                                    Case 107
+                                    Case CREATE_TYPE.acFrame
                                         wk += ".Tag"
                                 End Select
                                 VBSourceDetailObj.WordArray(i) = wk
                             Else
                                 Dim wk As String
                                 Select Case ConType
-                                    Case 100, 101, 105, 106, 107, 109
+                                    Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox, CREATE_TYPE.acFrame, CREATE_TYPE.acTextBox
                                         wk = "CurrentRow(""" & ConSour & """)"
                                     Case Else
                                         wk = VBSourceDetailObj.WordArray(i).Replace("!", ".")
@@ -568,18 +569,18 @@ Public Class VBSourceChange
                         If ConSour = "-1" Or ConSour.Substring(0, 1) = "=" Then
                             Dim wk As String = VBSourceDetailObj.WordArray(i).Replace("!", ".")
                             Select Case ConType
-                                Case 100, 101, 109
+                                Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acTextBox
                                     wk += ".Text"
-                                Case 105, 106
+                                Case CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox
                                     wk += ".Checked"
-                                Case 107
+                                Case CREATE_TYPE.acFrame
                                     wk += ".Tag"
                             End Select
                             VBSourceDetailObj.WordArray(i) = wk
                         Else
                             Dim wk As String
                             Select Case ConType
-                                Case 100, 101, 105, 106, 107, 109
+                                Case CREATE_TYPE.acLabel, CREATE_TYPE.acBox, CREATE_TYPE.acOptionButton, CREATE_TYPE.acCheckBox, CREATE_TYPE.acFrame, CREATE_TYPE.acTextBox
                                     wk = "CurrentRow(""" & ConSour & """)"
                                 Case Else
                                     wk = VBSourceDetailObj.WordArray(i).Replace("!", ".")
