@@ -398,7 +398,7 @@ Public Class FormConvart
         Dim RecordSelectorAfterPositionChangeString As String
         Dim r As Integer
         Dim g As Integer
-        Dim b As Integer
+        Dim BackColorInt As Integer
         Dim BackStyleInt As Integer
         Dim dr As System.Data.DataRow
         Dim DrProperty As System.Data.DataRow
@@ -407,8 +407,8 @@ Public Class FormConvart
         Dim ControlPropertyString As String
         Dim IsRecordSelector As Boolean
         Dim IsNavigateButton As Boolean
+        Dim ControlWidth As Integer
         Dim ControlHeight As Integer
-        Dim HC As Integer
         Dim RC As Integer
         Dim FormPictureString As String
         Dim IsPicture As Boolean
@@ -420,14 +420,14 @@ Public Class FormConvart
         Dim ControlTop As Integer
         Dim DrCH As System.Data.DataRow
         Dim FormControlHeaderAry As New ArrayList
-        Dim TableNameString As String
+        Dim SchemaXmlString As String
         Dim FormRecordSouceStringOneRow As String
         Dim DataSetNameString As String
         Dim XsdFileString As String
         Dim VbChange As VBSourceChange
         Dim PrivateDimString, LoadEventProcString1, LoadEventProcString2 As String
         Dim UserSouceString As String
-        Dim ProgramString As String
+        Dim DataSetInstanceString As String
         Dim WriteStreamWriter As StreamWriter
 
         Dim ProcessPgm As Process
@@ -481,17 +481,17 @@ Public Class FormConvart
                 DataSetNameString = ChangeDatasetName(FormNameString & "DataSet")
 
                 'データソースをデータセットにする
-                TableNameString = Saccess.GetRecordSouceXML(FormRecordSouceStringOneRow, DataSetNameString)
+                SchemaXmlString = Saccess.GetRecordSouceXML(FormRecordSouceStringOneRow, DataSetNameString)
                 ' An empty schema string leaves the form unbound, exactly as if it had no record
                 ' source.
-                If Not TableNameString = "" Then
+                If Not SchemaXmlString = "" Then
                     XsdFileString = Com.OutputPath + "\" + DataSetNameString + ".xsd"
                     ' The schema is written with code page 1200. The default DataSet name
                     ' "NewDataSet" in the schema text is replaced first, so the generated class
                     ' carries the data set name.
                     WriteStreamWriter = New StreamWriter(XsdFileString, False, System.Text.Encoding.GetEncoding(1200))
-                    TableNameString = TableNameString.Replace("NewDataSet", DataSetNameString)
-                    WriteStreamWriter.Write(TableNameString)
+                    SchemaXmlString = SchemaXmlString.Replace("NewDataSet", DataSetNameString)
+                    WriteStreamWriter.Write(SchemaXmlString)
                     WriteStreamWriter.Flush()
                     WriteStreamWriter.Close()
 
@@ -649,15 +649,15 @@ Public Class FormConvart
 
                 ' GetControlProperty results are converted with CInt, so a non-numeric value
                 ' throws an exception out of CreateMain.
-                b = CInt(Saccess.GetControlProperty(FormNameString, controlNameString, "BackColor"))
+                BackColorInt = CInt(Saccess.GetControlProperty(FormNameString, controlNameString, "BackColor"))
                 BackStyleInt = CInt(Saccess.GetControlProperty(FormNameString, controlNameString, "BackStyle"))
                 ' Only values from 1 to 16777215, which are below 2^24, count as an explicit
                 ' color. Such a color is written as FromArgb of the unpacked bytes, or as
                 ' Transparent when BackStyle is 0. Zero, negative and larger values fall through
                 ' to the type defaults.
-                If b > 0 And b < 16777216 Then
+                If BackColorInt > 0 And BackColorInt < 16777216 Then
                     IsBackColor = False
-                    ChangeRGB(b, r, g, intWork)
+                    ChangeRGB(BackColorInt, r, g, intWork)
                     If BackStyleInt = 0 Then
 
                         ControlPropertyString += "        Me." + controlNameString + ".BackColor = System.Drawing.Color.Transparent" + vbCrLf
@@ -764,17 +764,15 @@ Public Class FormConvart
                 ControlPropertyString += "        Me." + controlNameString + ".Location = New System.Drawing.Point(" & ControlLeft & "," & ControlTop & ")" + vbCrLf
                 ControlPropertyString += "        Me." + controlNameString + ".Name =""" + controlNameString + """" + vbCrLf
 
-                ' ControlHeight holds the control's width in pixels here, and HC holds its height;
-                ' together they become Size(width, height).
-                ControlHeight = TwipToPixcel(Row("Width"))
-                HC = TwipToPixcel(Row("Height"))
+                ControlWidth = TwipToPixcel(Row("Width"))
+                ControlHeight = TwipToPixcel(Row("Height"))
 
                 Select Case Row("ControlType")
                     Case Reports.clsConst.CREATE_TYPE.acLabel
                         ' A label wider than 30 pixels is widened by 7 pixels when it has no
                         ' special effect, no border and no explicit back color. IsBackColor was
                         ' cleared above when a color in range was found.
-                        If ControlHeight > 30 Then
+                        If ControlWidth > 30 Then
                             intWork = CInt(Saccess.GetControlProperty(FormNameString, controlNameString, "SpecialEffect"))
                             If intWork > 0 Then
                                 IsBackColor = False
@@ -785,16 +783,16 @@ Public Class FormConvart
                                 End If
                             End If
                             If IsBackColor Then
-                                ControlHeight += 7
+                                ControlWidth += 7
                             End If
                         End If
                     ' Frames get 8 extra pixels of height.
                     Case Reports.clsConst.CREATE_TYPE.acFrame
-                        HC += 8
+                        ControlHeight += 8
 
                 End Select
 
-                ControlPropertyString += "        Me." + controlNameString + ".Size = New System.Drawing.Size(" & ControlHeight & "," & HC & ")" + vbCrLf
+                ControlPropertyString += "        Me." + controlNameString + ".Size = New System.Drawing.Size(" & ControlWidth & "," & ControlHeight & ")" + vbCrLf
                 ' Type-specific settings are appended after Location, Name and Size. The ByRef
                 ' arguments let these procedures extend the property text, the load-event text,
                 ' the position-change text, the user source and the picture flag.
@@ -939,9 +937,9 @@ Public Class FormConvart
                 End If
                 ControlPropertyString += "        Me.PanelHeader.Location = New System.Drawing.Point(0, 0)" + vbCrLf
                 ControlPropertyString += "        Me.PanelHeader.Name = ""PanelHeader""" + vbCrLf
-                ControlHeight = TwipToPixcel(dr("Form_Width"))
-                HC = TwipToPixcel(dr("Form_Heder_Height"))
-                ControlPropertyString += "        Me.PanelHeader.Size = New System.Drawing.Size(" + ControlHeight.ToString + ", " + HC.ToString + ")" + vbCrLf
+                ControlWidth = TwipToPixcel(dr("Form_Width"))
+                ControlHeight = TwipToPixcel(dr("Form_Heder_Height"))
+                ControlPropertyString += "        Me.PanelHeader.Size = New System.Drawing.Size(" + ControlWidth.ToString + ", " + ControlHeight.ToString + ")" + vbCrLf
                 ' The panel joins the list added to the form's Controls, after the detail
                 ' controls.
                 nomalControlArray.Add("Me.PanelHeader")
@@ -970,23 +968,23 @@ Public Class FormConvart
                 End If
                 ' The footer is placed below the header and detail sections; for example, 720 +
                 ' 2880 twips gives a y position of 240.
-                HC = TwipToPixcel(dr("Form_Heder_Height") + dr("Form_Detail_Height"))
-                ControlPropertyString += "        Me.PanelFooter.Location = New System.Drawing.Point(0, " & HC & ")" + vbCrLf
+                ControlHeight = TwipToPixcel(dr("Form_Heder_Height") + dr("Form_Detail_Height"))
+                ControlPropertyString += "        Me.PanelFooter.Location = New System.Drawing.Point(0, " & ControlHeight & ")" + vbCrLf
                 ControlPropertyString += "        Me.PanelFooter.Name = ""PanelFooter""" + vbCrLf
-                ControlHeight = TwipToPixcel(dr("Form_Width"))
-                HC = TwipToPixcel(dr("Form_Footer_Height"))
-                ControlPropertyString += "        Me.PanelFooter.Size = New System.Drawing.Size(" + ControlHeight.ToString + ", " + HC.ToString + ")" + vbCrLf
+                ControlWidth = TwipToPixcel(dr("Form_Width"))
+                ControlHeight = TwipToPixcel(dr("Form_Footer_Height"))
+                ControlPropertyString += "        Me.PanelFooter.Size = New System.Drawing.Size(" + ControlWidth.ToString + ", " + ControlHeight.ToString + ")" + vbCrLf
                 nomalControlArray.Add("Me.PanelFooter")
             End If
 
 
             'Dsを書く
-            ProgramString = FormRecordSouceString + "1"
+            DataSetInstanceString = FormRecordSouceString + "1"
             ' The instance field is the data set name plus "1", e.g. OrdersDataSet1, qualified by
             ' the project name. The control bindings and AddNavigateSource use the same name.
             If Not FormRecordSouceString = "" Then
-                FriendWithEvents += "    Friend WithEvents " + ProgramString + " As " + Com.ProjectName + "." + FormRecordSouceString + vbCrLf
-                ControlNewString += "        Me." + ProgramString + " = New " & Com.ProjectName & "." & FormRecordSouceString & vbCrLf
+                FriendWithEvents += "    Friend WithEvents " + DataSetInstanceString + " As " + Com.ProjectName + "." + FormRecordSouceString + vbCrLf
+                ControlNewString += "        Me." + DataSetInstanceString + " = New " & Com.ProjectName & "." & FormRecordSouceString & vbCrLf
 
             End If
             ' These tests repeat the panel-creation tests, so every SuspendLayout here matches a
@@ -1000,12 +998,12 @@ Public Class FormConvart
             ' BeginInit pairs with the EndInit near the end under the same test. The data set name
             ' and the ja-JP locale are set between the two calls.
             If Not FormRecordSouceString = "" Then
-                ControlNewString += "        CType(Me." + ProgramString + ", System.ComponentModel.ISupportInitialize).BeginInit()" + vbCrLf
+                ControlNewString += "        CType(Me." + DataSetInstanceString + ", System.ComponentModel.ISupportInitialize).BeginInit()" + vbCrLf
                 ControlPropertyString += "        '" + vbCrLf
-                ControlPropertyString += "        '" + ProgramString + vbCrLf
+                ControlPropertyString += "        '" + DataSetInstanceString + vbCrLf
                 ControlPropertyString += "        '" + vbCrLf
-                ControlPropertyString += "        Me." + ProgramString + ".DataSetName = """ + FormRecordSouceString + """" + vbCrLf
-                ControlPropertyString += "        Me." + ProgramString + ".Locale = New System.Globalization.CultureInfo(""ja-JP"")" + vbCrLf
+                ControlPropertyString += "        Me." + DataSetInstanceString + ".DataSetName = """ + FormRecordSouceString + """" + vbCrLf
+                ControlPropertyString += "        Me." + DataSetInstanceString + ".Locale = New System.Globalization.CultureInfo(""ja-JP"")" + vbCrLf
             End If
 
             ControlPropertyString += "        '" + vbCrLf
@@ -1076,7 +1074,7 @@ Public Class FormConvart
                 ControlPropertyString += "        Me.PanelFooter.ResumeLayout(False)" + vbCrLf
             End If
             If Not FormRecordSouceString = "" Then
-                ControlPropertyString += "        CType(Me." + ProgramString + ", System.ComponentModel.ISupportInitialize).EndInit()" + vbCrLf
+                ControlPropertyString += "        CType(Me." + DataSetInstanceString + ", System.ComponentModel.ISupportInitialize).EndInit()" + vbCrLf
             End If
             ControlPropertyString += "        Me.ResumeLayout(False)" + vbCrLf
             ' The resources declaration is placed before all New statements, because the image
@@ -1358,9 +1356,9 @@ Public Class FormConvart
 
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
         If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-            Dim ProgramString2 = FormRecordSouceString + "1"
+            Dim DataSetInstanceString = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
-                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Text"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Text"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
             End If
         End If
 
@@ -1477,9 +1475,9 @@ Public Class FormConvart
             Case "Value List"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    Dim ProgramString2 = FormRecordSouceString + "1"
+                    Dim DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
 
@@ -1532,9 +1530,9 @@ Public Class FormConvart
             Case "Table/Query"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    Dim ProgramString2 = FormRecordSouceString + "1"
+                    Dim DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
                 ColumnCountInt = CInt(Saccess.GetControlProperty(FormNameString, ControlName, "ColumnCount"))
@@ -1565,12 +1563,12 @@ Public Class FormConvart
             ' Field List: FieldListItemListCreate builds the items from the RowSource, and the
             ' value member is always ListData1.
             Case "Field List"
-                Dim ArrayStr, ArrayIndex As String
+                Dim ArrayStr, DataSetInstanceString As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    ArrayIndex = FormRecordSouceString + "1"
+                    DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ArrayIndex & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
 
@@ -1625,9 +1623,9 @@ Public Class FormConvart
             Case "Value List"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    Dim ProgramString2 = FormRecordSouceString + "1"
+                    Dim DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
                 ColumnCountInt = CInt(Saccess.GetControlProperty(FormNameString, ControlName, "ColumnCount"))
@@ -1678,9 +1676,9 @@ Public Class FormConvart
             Case "Table/Query"
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    Dim ProgramString2 = FormRecordSouceString + "1"
+                    Dim DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
                 ColumnCountInt = CInt(Saccess.GetControlProperty(FormNameString, ControlName, "ColumnCount"))
@@ -1712,12 +1710,12 @@ Public Class FormConvart
 
 
             Case "Field List"
-                Dim ArrayStr, ArrayIndex As String
+                Dim ArrayStr, DataSetInstanceString As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-                    ArrayIndex = FormRecordSouceString + "1"
+                    DataSetInstanceString = FormRecordSouceString + "1"
                     If InStr(ControlSourceString, "=") = 0 Then
-                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & ArrayIndex & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                        ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
                 ArrayStr = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
@@ -1749,9 +1747,9 @@ Public Class FormConvart
         Dim ControlSourceString As String
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
         If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-            Dim ProgramString2 = FormRecordSouceString + "1"
+            Dim DataSetInstanceString = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
-                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
             End If
         End If
     End Sub
@@ -1786,9 +1784,9 @@ Public Class FormConvart
         Dim ControlSourceString As String
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
         If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-            Dim ProgramString2 = FormRecordSouceString + "1"
+            Dim DataSetInstanceString = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
-                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Tag"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Tag"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
 
                 RecordSelectorAfterPositionChangeString += "        Call CommonAccessClass.FrameControlSet(" + ControlName + ", Row)" + vbCrLf
 
@@ -1815,9 +1813,9 @@ Public Class FormConvart
 
         ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
         If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
-            Dim ProgramString2 = FormRecordSouceString + "1"
+            Dim DataSetInstanceString = FormRecordSouceString + "1"
             If InStr(ControlSourceString, "=") = 0 Then
-                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & ProgramString2 & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
+                ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""Checked"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
             End If
         End If
 

@@ -338,7 +338,7 @@ Public Class MDBAccess
 
     End Function
 
-    Public Function GetControlProperty(ByVal formName As String, ByVal ControlName As String, ByVal Pnameas As String) As String
+    Public Function GetControlProperty(ByVal formName As String, ByVal ControlName As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -351,7 +351,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ControlProperty Where Form_Name = ? and Control_Name = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(formName, ""))
         DBCommand.Parameters.AddWithValue("?", If(ControlName, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -367,7 +367,7 @@ Public Class MDBAccess
 
     End Function
 
-    Public Function GetReportControlProperty(ByVal ReportName As String, ByVal ControlName As String, ByVal Pnameas As String) As String
+    Public Function GetReportControlProperty(ByVal ReportName As String, ByVal ControlName As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -380,7 +380,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ReportControlProperty Where Report_Name = ? and Control_Name = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(ReportName, ""))
         DBCommand.Parameters.AddWithValue("?", If(ControlName, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -397,7 +397,7 @@ Public Class MDBAccess
     End Function
 
 
-    Public Function GetReportControlProperty2(ByVal ReportName As String, ByVal ControlName As String, ByVal Pnameas As String) As String
+    Public Function GetReportControlProperty2(ByVal ReportName As String, ByVal ControlName As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -410,7 +410,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ReportControlProperty Where Report_Name = ? and Control_Name = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(ReportName, ""))
         DBCommand.Parameters.AddWithValue("?", If(ControlName, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -426,7 +426,7 @@ Public Class MDBAccess
 
     End Function
 
-    Public Function GetControlProperty2(ByVal formName As String, ByVal ControlName As String, ByVal Pnameas As String) As String
+    Public Function GetControlProperty2(ByVal formName As String, ByVal ControlName As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -439,7 +439,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ControlProperty Where Form_Name = ? and Control_Name = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(formName, ""))
         DBCommand.Parameters.AddWithValue("?", If(ControlName, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -455,7 +455,7 @@ Public Class MDBAccess
 
     End Function
 
-    Public Function GetControlProperty3(ByVal formName As String, ByVal ControlName As String, ByVal Pnameas As String) As String
+    Public Function GetControlProperty3(ByVal formName As String, ByVal ControlName As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -468,7 +468,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ControlProperty Where Form_Name = ? and Control_Name = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(formName, ""))
         DBCommand.Parameters.AddWithValue("?", If(ControlName, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -485,7 +485,7 @@ Public Class MDBAccess
     End Function
 
 
-    Public Function GetFormProperty(ByVal formName As String, ByVal vSection As String, ByVal Pnameas As String) As String
+    Public Function GetFormProperty(ByVal formName As String, ByVal vSection As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -498,7 +498,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From FormProperty Where Form_Name = ? and vSection = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(formName, ""))
         DBCommand.Parameters.AddWithValue("?", If(vSection, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -514,7 +514,7 @@ Public Class MDBAccess
 
     End Function
 
-    Public Function GetReportProperty(ByVal ReportName As String, ByVal vSection As String, ByVal Pnameas As String) As String
+    Public Function GetReportProperty(ByVal ReportName As String, ByVal vSection As String, ByVal PropertyName As String) As String
 
         Dim DBConnecting As New OleDbConnection
         Dim DBCommand As New OleDbCommand
@@ -527,7 +527,7 @@ Public Class MDBAccess
         DBCommand.CommandText = "Select Value From ReportProperty Where Report_Name = ? and vSection = ? and Property_name = ? "
         DBCommand.Parameters.AddWithValue("?", If(ReportName, ""))
         DBCommand.Parameters.AddWithValue("?", If(vSection, ""))
-        DBCommand.Parameters.AddWithValue("?", If(Pnameas, ""))
+        DBCommand.Parameters.AddWithValue("?", If(PropertyName, ""))
         DBCommand.Connection = DBConnecting
         DBDataAdapter.SelectCommand = DBCommand
 
@@ -579,7 +579,7 @@ Public Class MDBAccess
         Dim DBDataAdapter As New OleDbDataAdapter
         Dim DS As New DataSet
         Dim i As Integer
-        Dim ds2 As String
+        Dim ControlSourceString As String
 
         DBConnecting.ConnectionString = Com.GetConnectionString
 
@@ -599,9 +599,9 @@ Public Class MDBAccess
         DataSourceArray.Clear()
         For i = 0 To DS.Tables(0).Rows.Count - 1
             ControlArray.Add(DS.Tables(0).Rows(i)("Control_Name"))
-            ds2 = GetControlProperty(formName, DS.Tables(0).Rows(i)("Control_Name"), "ControlSource")
-            If ds2 = "-1" Then ds2 = ""
-            DataSourceArray.Add(ds2)
+            ControlSourceString = GetControlProperty(formName, DS.Tables(0).Rows(i)("Control_Name"), "ControlSource")
+            If ControlSourceString = "-1" Then ControlSourceString = ""
+            DataSourceArray.Add(ControlSourceString)
         Next
 
     End Sub

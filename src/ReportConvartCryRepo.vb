@@ -402,7 +402,7 @@ CheckEventsEnd:
             Dim strCaption As String
             Dim sctp As CRAXDRT.TextObject
             Dim strBackStyle As Integer
-            Dim strBackColorStyle As Integer
+            Dim FontCharSetInt As Integer
             Dim BitMapStr As String
             Dim OleObject As CRAXDRT.OleObject
             Dim boxo As CRAXDRT.BoxObject
@@ -468,10 +468,10 @@ CheckEventsEnd:
                     FontCharSet = objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "TextFontCharSet")
 
                     ' strBackStyle here holds FontStyle bits (bold 1, italic 2, underline 4) and
-                    ' strBackColorStyle the GDI character set; both start at defaults before the
+                    ' FontCharSetInt the GDI character set; both start at defaults before the
                     ' properties are checked.
                     strBackStyle = 0
-                    strBackColorStyle = &H80
+                    FontCharSetInt = &H80
 
                     intFontSize = 10
 
@@ -492,9 +492,9 @@ CheckEventsEnd:
 
                     ' When the character set is unavailable the default set above is kept.
                     If FontCharSet = "-1" Then
-                        strBackColorStyle = &H80
+                        FontCharSetInt = &H80
                     Else
-                        strBackColorStyle = CInt(FontCharSet)
+                        FontCharSetInt = CInt(FontCharSet)
                     End If
 
                     ' A missing size falls back to 10 points; CInt rounds a fractional size to a
@@ -509,7 +509,7 @@ CheckEventsEnd:
                     ' an earlier control in this report, or Nothing for the first, and that is
                     ' what gets copied below.
                     Try
-                        fnt = New System.Drawing.Font(FontName, intFontSize, CType(strBackStyle, System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CByte(strBackColorStyle))
+                        fnt = New System.Drawing.Font(FontName, intFontSize, CType(strBackStyle, System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CByte(FontCharSetInt))
                     Catch
 
                     End Try

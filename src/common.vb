@@ -341,7 +341,7 @@ Public Class VBSourceStore
     Private Sub CreateSourceArray(ByVal Source As String)
         Dim sourceString As String = Source
         '改行で分割する
-        Dim werr As String()
+        Dim SourceLines As String()
         Dim i As Integer
         Dim bProcLine As Boolean
         Dim iIndex As Integer
@@ -349,7 +349,7 @@ Public Class VBSourceStore
 
         ' Only CR is a separator; any LF is stripped later by the VBSourceDetail constructor.
         ' Text without CR becomes a single line.
-        werr = sourceString.Split(New Char() {ControlChars.Cr})
+        SourceLines = sourceString.Split(New Char() {ControlChars.Cr})
 
 
         'ソース行分ループする
@@ -361,8 +361,8 @@ Public Class VBSourceStore
         bProcLine = False
         Dim detail As VBSourceDetail
         Dim IsDim As Boolean = False '2005.05.07 add
-        For i = 0 To UBound(werr)
-            detail = New VBSourceDetail(werr(i))
+        For i = 0 To UBound(SourceLines)
+            detail = New VBSourceDetail(SourceLines(i))
 
             ' Every line starts as logic; the checks below override this, and a later match
             ' wins over an earlier one.
