@@ -918,7 +918,7 @@ Public Class VBSourceChange
                 ElseIf IsTypeStructure Then               '--- 構造体の中にいる！
                     '---    [変数名]$(FixLength)
                     '---    [変数名] As ~
-                    If SourceDetailObj.WordArray(1) = "(" Then     '4.3.1/1.1
+                    If SourceDetailObj.WordArray(1) = "(" Then
                         Initializer &= ("      ReDim " & PSTRING.pStrICpy(SourceObject.Detail(i).NewSource, " As ") & vbCrLf)
                         Dim ArrayLength As String = SourceDetailObj.WordArray(2)
                         Dim ArrayAttribute As String = "<VBFixedArray(" & ArrayLength & ")> "

@@ -343,13 +343,13 @@ Partial Module ZZPrint
         Dim Ac2vb As Access2VBnet.Access2VBnetMain
         Ac2vb = New Access2VBnet.Access2VBnetMainClass()
 
-        '1.コピーファイルの作成
+        'コピーファイルの作成
         System.IO.File.Copy(Com.MdbCopyPath & "ac.mdb", Com.MDBFile, True)
 
-        '2.MDBの設定
+        'MDBの設定
         Com.MDBTargetFile = ProjectFileName
 
-        '3.Access2VBnetの準備
+        'Access2VBnetの準備
         Ac2vb = New Access2VBnet.Access2VBnetMainClass()
         Dim KeyTarget As Access2VBnet.Access2VBnetMain = Ac2vb
         'ドライバーにアクセスするためのキーの設定
@@ -371,7 +371,7 @@ Partial Module ZZPrint
         End If
         Dim MdbAccessor As New Obledor.MDBAccess(Com)
 
-        '4.スタート画面の検索
+        'スタート画面の検索
         Dim FormListDB As DataSet
         Dim MdbNameDB As DataSet
         Dim FullPathDB As DataSet
@@ -420,7 +420,7 @@ Partial Module ZZPrint
         ' Also creates missing parent folders, and does nothing if the folder already exists.
         Call Directory.CreateDirectory(Com.OutputPath)
 
-        '7.メイン処理（コンバート）の実行
+        'メイン処理（コンバート）の実行
         Dim fBar As New frmProgBar
         ' Shown modelessly so CreateMain can update it during the conversion; afterwards it is
         ' closed.
@@ -431,7 +431,7 @@ Partial Module ZZPrint
         Call FormConv.CreateMain(fBar)
         fBar.Close()
 
-        '8.プロジェクトコピー終了時のMDBの変更点
+        'プロジェクトコピー終了時のMDBの変更点
         System.IO.File.Copy(Com.MDBTargetFile, Com.OutputPath & FN_DIRECTORY & sMdbNameValue & "." & FN_MDB, True)
 
     End Sub

@@ -360,7 +360,6 @@ Public Class VBSourceStore
 
         bProcLine = False
         Dim detail As VBSourceDetail
-        Dim IsDim As Boolean = False '2005.05.07 add
         For i = 0 To UBound(SourceLines)
             detail = New VBSourceDetail(SourceLines(i))
 
@@ -416,15 +415,12 @@ Public Class VBSourceStore
             ' Lines before the first procedure, or after an End Sub or End Function, get an
             ' empty name.
             detail.ProcName = LastProcSub
-            If Not IsDim Then
-                VBSourceDetailsArray.Add(detail)
-            End If
+            VBSourceDetailsArray.Add(detail)
 
             If bProcLine Then
                 LastProcSub = ""
             End If
             bProcLine = False
-            IsDim = False '2005.05.07 add
         Next
     End Sub
 
