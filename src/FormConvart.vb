@@ -1143,14 +1143,14 @@ Public Class FormConvart
         Dim WriteStreamWriter As StreamWriter
         Dim File_TemplateString As String
 
-        Dim ProgramString2 As String
+        Dim ModuleVB_String As String
         Dim ProgramString As String
         For i = 0 To Ds.Tables("ModuleList").Rows.Count - 1
             Dr = Ds.Tables("ModuleList").Rows(i)
             ' The template is reread for each module because Replace consumes its placeholders.
             File_TemplateString = Com.TemplatePath + "ModuleVB.txt"
             ReadStreamReader = New StreamReader(File_TemplateString, System.Text.Encoding.GetEncoding(932))
-            ProgramString2 = ReadStreamReader.ReadToEnd()
+            ModuleVB_String = ReadStreamReader.ReadToEnd()
             ReadStreamReader.Close()
 
             PrivateDimString = ""
@@ -1165,13 +1165,13 @@ Public Class FormConvart
             VbChange.Translate()
             UserSouceString = VbChange.UserSource
 
-            ProgramString2 = ProgramString2.Replace("@@ModuleName@@", CStr(ModuleNameString))
-            ProgramString2 = ProgramString2.Replace("@@UserSource@@", UserSouceString)
+            ModuleVB_String = ModuleVB_String.Replace("@@ModuleName@@", CStr(ModuleNameString))
+            ModuleVB_String = ModuleVB_String.Replace("@@UserSource@@", UserSouceString)
 
             ' ProgramString is reused: it held the module source and now holds the output path.
             ProgramString = Com.OutputPath + "\" & ModuleNameString & ".vb"
             WriteStreamWriter = New StreamWriter(ProgramString, False, System.Text.Encoding.GetEncoding(932))
-            WriteStreamWriter.Write(ProgramString2)
+            WriteStreamWriter.Write(ModuleVB_String)
             WriteStreamWriter.Close()
 
 

@@ -409,20 +409,18 @@ CheckEventsEnd:
             Dim lineo As CRAXDRT.LineObject
             Dim ScriptString As String
             Dim fieldo As CRAXDRT.FieldObject
-            Dim GB As String
-            Dim GL As Integer
+            Dim ControlSourceString As String
+            Dim LineStyle As Integer
             Dim fldf As CRAXDRT.FormulaFieldDefinition
-            Dim FeildObj As CRAXDRT.FieldObject
+            Dim FormulaFieldObj As CRAXDRT.FieldObject
             Dim FieldObj As CRAXDRT.FieldObject
             Dim filed As String
-            Dim GC1 As Integer
-            Dim GC2 As Integer
             Dim FieldObjString As String
 
             'コントロールをクローンする。コントロールは必ず伝わる
             ColumnDS = objDBACC.GetReportControlList(ReportNameObj)
 
-            Dim GroupHegerCode As Int32
+            Dim SectionCode As Int32
 
             GroupField = ""
             ' One pass per Access control: pick its Crystal section, read colours, font, position
@@ -435,18 +433,18 @@ CheckEventsEnd:
                 ControlName = ColumnDr("Control_Name")
 
                 '//////////////////////////////////////////////////////////////////////////////////
-                GroupHegerCode = ColumnDr("vSection")
+                SectionCode = ColumnDr("vSection")
                 ' Fixed sections map straight to Crystal names; any other section number is looked
                 ' up in GroupName, and a number with no entry there yields Nothing.
-                If GroupHegerCode = ReportSection.FormHeder Then
+                If SectionCode = ReportSection.FormHeder Then
                     SectionFullName = "RH"
-                ElseIf GroupHegerCode = ReportSection.PageHeder Then
+                ElseIf SectionCode = ReportSection.PageHeder Then
                     SectionFullName = "PH"
-                ElseIf GroupHegerCode = ReportSection.Detail Then
+                ElseIf SectionCode = ReportSection.Detail Then
                     SectionFullName = "D"
-                ElseIf GroupHegerCode = ReportSection.PageFooter Then
+                ElseIf SectionCode = ReportSection.PageFooter Then
                     SectionFullName = "PF"
-                ElseIf GroupHegerCode = ReportSection.FormFooter Then
+                ElseIf SectionCode = ReportSection.FormFooter Then
                     SectionFullName = "RF"
                 Else
                     SectionFullName = GroupName(ColumnDr("vSection"))
@@ -528,8 +526,8 @@ CheckEventsEnd:
                 ' A text box whose source is "" or "-1" has nothing to bind or calculate, so it is
                 ' rewritten in the row as a label and drawn from its Caption.
                 If ColumnDr("ControlType") = ControlTypeCode.TextBox Then
-                    GB = objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "ControlSource")
-                    If GB = "-1" Or GB = "" Then
+                    ControlSourceString = objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "ControlSource")
+                    If ControlSourceString = "-1" Or ControlSourceString = "" Then
                         ColumnDr("ControlType") = ControlTypeCode.Lavel
                         '計算やオブジェクトはありません。
                     End If
@@ -584,16 +582,16 @@ CheckEventsEnd:
                                 End If
                                 Select Case BorderStyle
                                     Case 2, 3
-                                        GL = CRAXDRT.CRLineStyle.crLSDashLine
+                                        LineStyle = CRAXDRT.CRLineStyle.crLSDashLine
                                     Case 4, 5, 6, 7
-                                        GL = CRAXDRT.CRLineStyle.crLSDotLine
+                                        LineStyle = CRAXDRT.CRLineStyle.crLSDotLine
                                     Case Else
-                                        GL = CRAXDRT.CRLineStyle.crLSSingleLine
+                                        LineStyle = CRAXDRT.CRLineStyle.crLSSingleLine
                                 End Select
-                                sctp.TopLineStyle = GL
-                                sctp.LeftLineStyle = GL
-                                sctp.BottomLineStyle = GL
-                                sctp.RightLineStyle = GL
+                                sctp.TopLineStyle = LineStyle
+                                sctp.LeftLineStyle = LineStyle
+                                sctp.BottomLineStyle = LineStyle
+                                sctp.RightLineStyle = LineStyle
                             End If
                             sctp.Name = ControlName
                             '//////////////////////////////////////////////////////////////////////////////////
@@ -722,16 +720,16 @@ CheckEventsEnd:
                                                 End If
                                                 Select Case BorderStyle
                                                     Case 2, 3
-                                                        GL = CRAXDRT.CRLineStyle.crLSDashLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSDashLine
                                                     Case 4, 5, 6, 7
-                                                        GL = CRAXDRT.CRLineStyle.crLSDotLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSDotLine
                                                     Case Else
-                                                        GL = CRAXDRT.CRLineStyle.crLSSingleLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSSingleLine
                                                 End Select
-                                                fieldo.TopLineStyle = GL
-                                                fieldo.LeftLineStyle = GL
-                                                fieldo.BottomLineStyle = GL
-                                                fieldo.RightLineStyle = GL
+                                                fieldo.TopLineStyle = LineStyle
+                                                fieldo.LeftLineStyle = LineStyle
+                                                fieldo.BottomLineStyle = LineStyle
+                                                fieldo.RightLineStyle = LineStyle
                                             End If
                                         Case Else
                                             Dim msg1 As String
@@ -790,59 +788,59 @@ CheckEventsEnd:
                                             ' "{@" & ControlName & "}" on the next line refers to
                                             ' exactly this formula.
                                             fldf = crxReport.FormulaFields.Add(ControlName, SorceField)
-                                            FeildObj = crxReport.Sections(SectionFullName).AddFieldObject("{@" & ControlName & "}", Left, Top)
-                                            FeildObj.Width = Width
-                                            FeildObj.Height = Height
+                                            FormulaFieldObj = crxReport.Sections(SectionFullName).AddFieldObject("{@" & ControlName & "}", Left, Top)
+                                            FormulaFieldObj.Width = Width
+                                            FormulaFieldObj.Height = Height
                                             If BackColor > 0 And BackColor < 16777216 Then
-                                                FeildObj.BackColor = BackColor
+                                                FormulaFieldObj.BackColor = BackColor
                                             End If
                                             If FontName <> "-1" Then
-                                                FeildObj.Font.Name = fnt.Name
-                                                FeildObj.Font.Size = fnt.Size
-                                                FeildObj.Font.Bold = fnt.Bold
-                                                FeildObj.Font.Italic = fnt.Italic
-                                                FeildObj.Font.Strikethrough = fnt.Strikeout
-                                                FeildObj.Font.Underline = fnt.Underline
-                                                FeildObj.Font.Charset = fnt.GdiCharSet
+                                                FormulaFieldObj.Font.Name = fnt.Name
+                                                FormulaFieldObj.Font.Size = fnt.Size
+                                                FormulaFieldObj.Font.Bold = fnt.Bold
+                                                FormulaFieldObj.Font.Italic = fnt.Italic
+                                                FormulaFieldObj.Font.Strikethrough = fnt.Strikeout
+                                                FormulaFieldObj.Font.Underline = fnt.Underline
+                                                FormulaFieldObj.Font.Charset = fnt.GdiCharSet
                                             End If
                                             If ForeColor > 0 And ForeColor < 16777216 Then
-                                                FeildObj.TextColor = ForeColor
+                                                FormulaFieldObj.TextColor = ForeColor
                                             End If
 
-                                            GC1 = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "TextAlign"))
-                                            FeildObj.HorAlignment = GC1
+                                            TextAlign = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "TextAlign"))
+                                            FormulaFieldObj.HorAlignment = TextAlign
 
                                             ' CanGrow lets a formula result longer than the box
                                             ' extend it downward instead of being cut off.
-                                            FeildObj.CanGrow = True
+                                            FormulaFieldObj.CanGrow = True
 
                                             BorderStyle = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "BorderStyle"))
                                             If BorderStyle > 0 Then
                                                 BorderColor = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "BorderColor"))
                                                 If BorderColor > 0 And BorderColor < 16777216 Then
-                                                    FeildObj.BorderColor = BorderColor
+                                                    FormulaFieldObj.BorderColor = BorderColor
                                                 End If
                                                 Select Case BorderStyle
                                                     Case 2, 3
-                                                        GL = CRAXDRT.CRLineStyle.crLSDashLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSDashLine
                                                     Case 4, 5, 6, 7
-                                                        GL = CRAXDRT.CRLineStyle.crLSDotLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSDotLine
                                                     Case Else
-                                                        GL = CRAXDRT.CRLineStyle.crLSSingleLine
+                                                        LineStyle = CRAXDRT.CRLineStyle.crLSSingleLine
                                                 End Select
-                                                FeildObj.TopLineStyle = GL
-                                                FeildObj.LeftLineStyle = GL
-                                                FeildObj.BottomLineStyle = GL
-                                                FeildObj.RightLineStyle = GL
+                                                FormulaFieldObj.TopLineStyle = LineStyle
+                                                FormulaFieldObj.LeftLineStyle = LineStyle
+                                                FormulaFieldObj.BottomLineStyle = LineStyle
+                                                FormulaFieldObj.RightLineStyle = LineStyle
                                             End If
                                             DecimalPlaces = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "DecimalPlaces"))
                                             ' For formulas, 0, negative values and 255 all give 0
                                             ' decimal places; any other positive value is used as
                                             ' is.
                                             If DecimalPlaces > 0 And DecimalPlaces <> 255 Then
-                                                FeildObj.DecimalPlaces = DecimalPlaces
+                                                FormulaFieldObj.DecimalPlaces = DecimalPlaces
                                             Else
-                                                FeildObj.DecimalPlaces = 0
+                                                FormulaFieldObj.DecimalPlaces = 0
                                             End If
                                     End Select
                                 Else
@@ -872,8 +870,8 @@ CheckEventsEnd:
                                     If ForeColor > 0 And ForeColor < 16777216 Then
                                         FieldObj.TextColor = ForeColor
                                     End If
-                                    GC2 = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "TextAlign"))
-                                    FieldObj.HorAlignment = GC2
+                                    TextAlign = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "TextAlign"))
+                                    FieldObj.HorAlignment = TextAlign
 
                                     BorderStyle = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "BorderStyle"))
                                     If BorderStyle > 0 Then
@@ -884,16 +882,16 @@ CheckEventsEnd:
                                         End If
                                         Select Case BorderStyle
                                             Case 2, 3
-                                                GL = CRAXDRT.CRLineStyle.crLSDashLine
+                                                LineStyle = CRAXDRT.CRLineStyle.crLSDashLine
                                             Case 4, 5, 6, 7
-                                                GL = CRAXDRT.CRLineStyle.crLSDotLine
+                                                LineStyle = CRAXDRT.CRLineStyle.crLSDotLine
                                             Case Else
-                                                GL = CRAXDRT.CRLineStyle.crLSSingleLine
+                                                LineStyle = CRAXDRT.CRLineStyle.crLSSingleLine
                                         End Select
-                                        FieldObj.TopLineStyle = GL
-                                        FieldObj.LeftLineStyle = GL
-                                        FieldObj.BottomLineStyle = GL
-                                        FieldObj.RightLineStyle = GL
+                                        FieldObj.TopLineStyle = LineStyle
+                                        FieldObj.LeftLineStyle = LineStyle
+                                        FieldObj.BottomLineStyle = LineStyle
+                                        FieldObj.RightLineStyle = LineStyle
                                     End If
                                     DecimalPlaces = CInt(objDBACC.GetReportControlProperty(ReportNameObj, ControlName, "DecimalPlaces"))
                                     ' Any positive value, 255 included, is used as is; 0 or less
