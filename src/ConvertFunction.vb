@@ -160,18 +160,18 @@ Public Class ConvertFunction
     End Function
     ''' <summary>
     ''' Splices HenkanString into SerchString in place of Len(TaisyoString) characters starting at
-    ''' the 1-based position StringLength. It does not check that TaisyoString is really present
+    ''' the 1-based position StartPosition. It does not check that TaisyoString is really present
     ''' there.
     ''' </summary>
-    Public Shared Function ReplaceWord2(ByVal SerchString As String, ByVal TaisyoString As String, ByVal HenkanString As String, ByVal StringLength As Integer) As String
+    Public Shared Function ReplaceWord2(ByVal SerchString As String, ByVal TaisyoString As String, ByVal HenkanString As String, ByVal StartPosition As Integer) As String
         Dim StringTaisyoLen As Integer = Len(TaisyoString)
         Dim String01 As String
         Dim String02 As String
 
         'ファースト文字からひとつ前の文字まで
-        String01 = Left(SerchString, StringLength - 1)
+        String01 = Left(SerchString, StartPosition - 1)
         '対象文字列の後ろから最後まで
-        String02 = Mid(SerchString, StringLength + StringTaisyoLen)
+        String02 = Mid(SerchString, StartPosition + StringTaisyoLen)
 
         ' For example, ("x=A(1)", "A", "BB", 3) joins "x=" from Left, "BB", and "(1)" from Mid
         ' starting at 4.
@@ -183,7 +183,7 @@ Public Class ConvertFunction
         ' comment text are kept as they are, and tabs are never collapsed.
         Dim DOUBLEQT As Boolean = False
         Dim Count As Integer = 1
-        Dim WithObj As Integer
+        Dim NextPos As Integer
         ' KeyX becomes True at the first character that is neither a space nor a tab. Spaces
         ' before that point are indentation and are copied unchanged.
         Dim KeyX As Boolean = False
@@ -200,16 +200,16 @@ Public Class ConvertFunction
             '連続した空白をひとつにまとめる
             If (Mid(SerchString, Count, 1) = " ") And DOUBLEQT = False And KeyX = True Then
                 ' Finds the first non-space character after the run. If the run reaches the end of
-                ' the text, the loop exits with WithObj = Len + 1.
-                For WithObj = Count + 1 To Len(SerchString)
-                    If (Mid(SerchString, WithObj, 1) <> " ") Then
+                ' the text, the loop exits with NextPos = Len + 1.
+                For NextPos = Count + 1 To Len(SerchString)
+                    If (Mid(SerchString, NextPos, 1) <> " ") Then
                         Exit For
                     End If
                 Next
                 ' Count is moved to the last space of the run, so exactly one space is appended
                 ' and the For loop's Next continues after the run. For example, "a   b" becomes "a
                 ' b", and a trailing run leaves one space.
-                Count = WithObj - 1
+                Count = NextPos - 1
             End If
 
             ' Every character that is kept, including quotes and comment text, is appended here.
@@ -234,25 +234,25 @@ Public Class ConvertFunction
     Public Shared Function InStrX(ByVal SerchString As String, ByVal TaisyoString As String) As Integer
         Dim DOUBLEQT As Boolean = False
         Dim Count As Integer
-        Dim KeyChangeStr As Integer
+        Dim FoundPos As Integer
         Dim iStr_Taisyo_Len As Integer = Len(TaisyoString)
 
-        KeyChangeStr = 0
+        FoundPos = 0
         For Count = 1 To Len(SerchString)
             If Mid(SerchString, Count, 1) = "'" And DOUBLEQT = False Then
-                KeyChangeStr = 0
+                FoundPos = 0
                 Exit For
             End If
 
             If Mid(SerchString, Count, iStr_Taisyo_Len) = TaisyoString And DOUBLEQT = False Then
                 If Count = 1 Then
-                    KeyChangeStr = 1
+                    FoundPos = 1
                     Exit For
                 End If
                 ' A match preceded by any other character is skipped, and the scan continues to
                 ' the next position.
                 If Mid(SerchString, Count - 1, 1) Like "[ ().]" Or Mid(SerchString, Count - 1, 1) = vbTab Then
-                    KeyChangeStr = Count
+                    FoundPos = Count
                     Exit For
                 End If
             End If
@@ -265,7 +265,7 @@ Public Class ConvertFunction
                 End If
             End If
         Next
-        InStrX = KeyChangeStr
+        InStrX = FoundPos
     End Function
 
 
@@ -276,22 +276,22 @@ Public Class ConvertFunction
     Public Shared Function InStrX2(ByVal SerchString As String, ByVal TaisyoString As String) As Integer
         Dim DOUBLEQT As Boolean = False
         Dim Count As Integer
-        Dim KeyChangeStr As Integer
+        Dim FoundPos As Integer
         Dim iStr_Taisyo_Len As Integer = Len(TaisyoString)
 
-        KeyChangeStr = 0
+        FoundPos = 0
         For Count = 1 To Len(SerchString)
             If Mid(SerchString, Count, 1) = "'" And DOUBLEQT = False Then
-                KeyChangeStr = 0
+                FoundPos = 0
                 Exit For
             End If
 
             If Mid(SerchString, Count, iStr_Taisyo_Len) = TaisyoString And DOUBLEQT = False Then
                 If Count = 1 Then
-                    KeyChangeStr = 1
+                    FoundPos = 1
                     Exit For
                 End If
-                KeyChangeStr = Count
+                FoundPos = Count
                 Exit For
             End If
 
@@ -303,7 +303,7 @@ Public Class ConvertFunction
                 End If
             End If
         Next
-        InStrX2 = KeyChangeStr
+        InStrX2 = FoundPos
     End Function
 
 
@@ -314,13 +314,13 @@ Public Class ConvertFunction
     Public Shared Function InStrX3(ByVal SerchString As String, ByVal TaisyoString As String) As Integer
         Dim DOUBLEQT As Boolean = False
         Dim Count As Integer
-        Dim KeyChangeStr As Integer
+        Dim FoundPos As Integer
         Dim iStr_Taisyo_Len As Integer = Len(TaisyoString)
 
-        KeyChangeStr = 0
+        FoundPos = 0
         For Count = 1 To Len(SerchString)
             If Mid(SerchString, Count, iStr_Taisyo_Len) = TaisyoString And DOUBLEQT = False Then
-                KeyChangeStr = Count
+                FoundPos = Count
                 Exit For
             End If
 
@@ -332,7 +332,7 @@ Public Class ConvertFunction
                 End If
             End If
         Next
-        InStrX3 = KeyChangeStr
+        InStrX3 = FoundPos
     End Function
 
     ''' <summary>
