@@ -418,7 +418,7 @@ Public Class FormConvart
         Dim Row As DataRow
         Dim ControlLeft As Integer
         Dim ControlTop As Integer
-        Dim DrCH As System.Data.DataRow
+        Dim ContainerRow As System.Data.DataRow
         Dim FormControlHeaderAry As New ArrayList
         Dim SchemaXmlString As String
         Dim FormRecordSouceStringOneRow As String
@@ -594,12 +594,12 @@ Public Class FormConvart
                 ' the form, the header panel or the footer panel. Nested
                 ' controls are not queued here; their Controls.Add lines come from GetControlChild
                 ' on the container.
-                Dim strSection As String = Saccess.GetControlDepth(FormNameString, controlNameString)
+                Dim ContainerName As String = Saccess.GetControlDepth(FormNameString, controlNameString)
                 ControlLeft = 0
                 ControlTop = 0
 
-                If strSection <> "" Then DrCH = Saccess.GetControl(FormNameString, strSection)
-                If strSection = "" OrElse DrCH Is Nothing Then
+                If ContainerName <> "" Then ContainerRow = Saccess.GetControl(FormNameString, ContainerName)
+                If ContainerName = "" OrElse ContainerRow Is Nothing Then
                     Select Case Row("vSection")
                         Case common.ReportSection.Detail
                             nomalControlArray.Add("Me." + controlNameString)
@@ -612,14 +612,14 @@ Public Class FormConvart
                     ' The container's position in pixels is saved so that the child's location
                     ' below becomes relative to it. For example, a container Left of 1500 and a
                     ' child Left of 2250 twips give 150 - 100 = 50 pixels.
-                    ControlLeft = TwipToPixcel(DrCH("Left"))
-                    ControlTop = TwipToPixcel(DrCH("Top"))
+                    ControlLeft = TwipToPixcel(ContainerRow("Left"))
+                    ControlTop = TwipToPixcel(ContainerRow("Top"))
                     ' For a container of type 107 the saved offset is lowered by 8, which places
                     ' the child 8 pixels further down. A type-106 child inside it is rewritten to
                     ' 105 in the controlDs row, and its class name is looked up again. The
                     ' declaration, sizing and type-specific steps below therefore all treat it as
                     ' 105.
-                    If DrCH("ControlType") = Reports.clsConst.CREATE_TYPE.acFrame Then
+                    If ContainerRow("ControlType") = Reports.clsConst.CREATE_TYPE.acFrame Then
                         ControlTop -= 8
                         If Row("ControlType") = Reports.clsConst.CREATE_TYPE.acCheckBox Then
                             Row("ControlType") = Reports.clsConst.CREATE_TYPE.acOptionButton
@@ -745,7 +745,7 @@ Public Class FormConvart
                 ' header height is added before converting. For example, Top 300 with a 720-twip
                 ' header gives (300 + 720)\15 = 68. Header, footer and nested controls keep
                 ' coordinates relative to their panel or container.
-                If (Row("vSection") = common.ReportSection.Detail And strSection = "") Then
+                If (Row("vSection") = common.ReportSection.Detail And ContainerName = "") Then
                     ControlTop = TwipToPixcel(Row("Top") + dr("Form_Heder_Height"))
                 Else
                     ControlTop = TwipToPixcel(Row("Top")) - ControlTop
@@ -1464,8 +1464,8 @@ Public Class FormConvart
             End Select
         End If
         RowSourceTypeString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSourceType")
-        Dim ArrayS() As String
-        Dim ArrayS2() As String
+        Dim ColumnWidthArray() As String
+        Dim RowSourceArray() As String
         ' Value List: RowSource is split on ";" into one flat list, and each run of ColumnCount
         ' items forms one row. The display text is the first item whose ColumnWidths entry is not
         ' "0", and all items of the row form the value array. For example, ColumnCount 2, widths
@@ -1488,29 +1488,29 @@ Public Class FormConvart
                 ColumnWidthsString = Saccess.GetControlProperty(FormNameString, ControlName, "ColumnWidths")
                 RowSoutceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
                 If Not RowSoutceString = "" Then
-                    ArrayS = ColumnWidthsString.Split(New Char() {";"})
-                    ArrayS2 = RowSoutceString.Split(New Char() {";"})
+                    ColumnWidthArray = ColumnWidthsString.Split(New Char() {";"})
+                    RowSourceArray = RowSoutceString.Split(New Char() {";"})
                     LoadEventProc1String += "        Dim " & ControlName & "Array As New ArrayList" + vbCrLf
-                    For j = 0 To UBound(ArrayS2) Step ColumnCountInt
+                    For j = 0 To UBound(RowSourceArray) Step ColumnCountInt
                         LoadEventProc1String += "        " & ControlName & "Array.Add(New ItemListData("
                         LoadEventProc1String += """"
                         Cnt2 = 0
                         For Cnt = j To j + ColumnCountInt - 1
-                            If Cnt2 > UBound(ArrayS) Then
+                            If Cnt2 > UBound(ColumnWidthArray) Then
                                 Exit For
                             End If
-                            If Not ArrayS(Cnt2) = "0" Then
-                                LoadEventProc1String += ArrayS2(Cnt).Replace(ControlChars.Quote, "")
+                            If Not ColumnWidthArray(Cnt2) = "0" Then
+                                LoadEventProc1String += RowSourceArray(Cnt).Replace(ControlChars.Quote, "")
                                 Exit For
                             End If
                             Cnt2 += 1
                         Next Cnt
                         LoadEventProc1String += """,New String() {"
                         For Cnt = j To j + ColumnCountInt - 1
-                            If Cnt > UBound(ArrayS2) Then
+                            If Cnt > UBound(RowSourceArray) Then
                                 Exit For
                             End If
-                            LoadEventProc1String += """" + ArrayS2(Cnt).Replace(ControlChars.Quote, "") + """"
+                            LoadEventProc1String += """" + RowSourceArray(Cnt).Replace(ControlChars.Quote, "") + """"
                             If Not Cnt = j + ColumnCountInt - 1 Then
                                 LoadEventProc1String += ","
                             End If
@@ -1540,11 +1540,11 @@ Public Class FormConvart
                 ColumnWidthsString = Saccess.GetControlProperty(FormNameString, ControlName, "ColumnWidths")
                 RowSoutceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
                 If Not RowSoutceString = "" Then
-                    ArrayS = ColumnWidthsString.Split(New Char() {";"})
+                    ColumnWidthArray = ColumnWidthsString.Split(New Char() {";"})
                     LoadEventProc1String += "        Dim " & ControlName & "Array As ArrayList" + vbCrLf
                     For i = 0 To ColumnCountInt - 1
-                        If ArrayS.Length > i Then
-                            If Not ArrayS(i) = "0" Then
+                        If ColumnWidthArray.Length > i Then
+                            If Not ColumnWidthArray(i) = "0" Then
                                 ' The loop stops at the first visible column, so only one column
                                 ' number is passed.
                                 LoadEventProc1String += "        " & ControlName & "Array = CommonAccessClass.DBItemListCreate(""" & RowSoutceString & """," & i + 1 & ")" + vbCrLf
@@ -1563,7 +1563,7 @@ Public Class FormConvart
             ' Field List: FieldListItemListCreate builds the items from the RowSource, and the
             ' value member is always ListData1.
             Case "Field List"
-                Dim ArrayStr, DataSetInstanceString As String
+                Dim FieldListSourceString, DataSetInstanceString As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     DataSetInstanceString = FormRecordSouceString + "1"
@@ -1572,10 +1572,10 @@ Public Class FormConvart
                     End If
                 End If
 
-                ArrayStr = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
-                If Not ArrayStr = "" Then
+                FieldListSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
+                If Not FieldListSourceString = "" Then
                     LoadEventProc1String += "        Dim " & ControlName & "Array As ArrayList" + vbCrLf
-                    LoadEventProc1String += "        " & ControlName & "Array = CommonAccessClass.FieldListItemListCreate(""" & ArrayStr & """)" + vbCrLf
+                    LoadEventProc1String += "        " & ControlName & "Array = CommonAccessClass.FieldListItemListCreate(""" & FieldListSourceString & """)" + vbCrLf
                     LoadEventProc1String += "        If " & ControlName & "Array.Count <> 0 then" + vbCrLf
                     LoadEventProc1String += "            " & ControlName & ".DataSource = " & ControlName & "Array" + vbCrLf
                     LoadEventProc1String += "            " & ControlName & ".DisplayMember = ""DisplayData""" + vbCrLf
@@ -1616,8 +1616,8 @@ Public Class FormConvart
         End If
 
         RowSourceTypeString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSourceType")
-        Dim ArrayS() As String
-        Dim ArrayS2() As String
+        Dim ColumnWidthArray() As String
+        Dim RowSourceArray() As String
 
         Select Case RowSourceTypeString
             Case "Value List"
@@ -1632,11 +1632,11 @@ Public Class FormConvart
                 BoundColumnString = CInt(Saccess.GetControlProperty(FormNameString, ControlName, "BoundColumn"))
                 ColumnWidthsString = Saccess.GetControlProperty(FormNameString, ControlName, "ColumnWidths")
                 RowSoutceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
-                ArrayS = ColumnWidthsString.Split(New Char() {";"})
-                ArrayS2 = RowSoutceString.Split(New Char() {";"})
+                ColumnWidthArray = ColumnWidthsString.Split(New Char() {";"})
+                RowSourceArray = RowSoutceString.Split(New Char() {";"})
                 If Not RowSoutceString = "" Then
                     LoadEventProc1String += "        Dim " & ControlName & "Array As New ArrayList" + vbCrLf
-                    For j = 0 To UBound(ArrayS2) Step ColumnCountInt
+                    For j = 0 To UBound(RowSourceArray) Step ColumnCountInt
                         LoadEventProc1String += "        " & ControlName & "Array.Add(New ItemListData("
                         LoadEventProc1String += """"
                         Cnt2 = 0
@@ -1645,24 +1645,24 @@ Public Class FormConvart
                         ' example, widths "0;1440;1440" and the row 1;A;B display "A" & vbTab &
                         ' "B", while the values stay {"1","A","B"}.
                         For Cnt = j To j + ColumnCountInt - 1
-                            If Cnt2 > UBound(ArrayS) Then
+                            If Cnt2 > UBound(ColumnWidthArray) Then
                                 Exit For
                             End If
-                            If Not ArrayS(Cnt2) = "0" Then
+                            If Not ColumnWidthArray(Cnt2) = "0" Then
                                 If IsComma Then
                                     LoadEventProc1String += """ & vbTab & """
                                 End If
-                                LoadEventProc1String += ArrayS2(Cnt).Replace(ControlChars.Quote, "")
+                                LoadEventProc1String += RowSourceArray(Cnt).Replace(ControlChars.Quote, "")
                                 IsComma = True
                             End If
                             Cnt2 += 1
                         Next Cnt
                         LoadEventProc1String += """,New String() {"
                         For Cnt = j To j + ColumnCountInt - 1
-                            If Cnt > UBound(ArrayS2) Then
+                            If Cnt > UBound(RowSourceArray) Then
                                 Exit For
                             End If
-                            LoadEventProc1String += """" + ArrayS2(Cnt).Replace(ControlChars.Quote, "") + """"
+                            LoadEventProc1String += """" + RowSourceArray(Cnt).Replace(ControlChars.Quote, "") + """"
                             If Not Cnt = j + ColumnCountInt - 1 Then
                                 LoadEventProc1String += ","
                             End If
@@ -1686,14 +1686,14 @@ Public Class FormConvart
                 ColumnWidthsString = Saccess.GetControlProperty(FormNameString, ControlName, "ColumnWidths")
                 RowSoutceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
                 If Not RowSoutceString = "" Then
-                    ArrayS = ColumnWidthsString.Split(New Char() {";"})
+                    ColumnWidthArray = ColumnWidthsString.Split(New Char() {";"})
                     LoadEventProc1String += "        Dim " & ControlName & "Array As ArrayList" + vbCrLf
                     TextString = ""
                     ' Only numeric width entries are converted to pixels, and the trailing comma
                     ' is trimmed; for example, "0;1440;720" becomes New Integer() {0,96,48}.
-                    For i = 0 To UBound(ArrayS)
-                        If IsNumeric(ArrayS(i)) Then
-                            TextString += CStr(TwipToPixcel(CInt(ArrayS(i))))
+                    For i = 0 To UBound(ColumnWidthArray)
+                        If IsNumeric(ColumnWidthArray(i)) Then
+                            TextString += CStr(TwipToPixcel(CInt(ColumnWidthArray(i))))
                             TextString += ","
                         End If
                     Next
@@ -1710,7 +1710,7 @@ Public Class FormConvart
 
 
             Case "Field List"
-                Dim ArrayStr, DataSetInstanceString As String
+                Dim FieldListSourceString, DataSetInstanceString As String
                 ControlSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "ControlSource")
                 If Not ControlSourceString = "" And Not ControlSourceString = "-1" And Not FormRecordSouceString = "" Then
                     DataSetInstanceString = FormRecordSouceString + "1"
@@ -1718,10 +1718,10 @@ Public Class FormConvart
                         ControlPropertyString += "        Me." & ControlName & ".DataBindings.Add(New System.Windows.Forms.Binding(""SelectedValue"", Me." & DataSetInstanceString & ", """ & FormRecordSouceString & "." & ControlSourceString & """))" + vbCrLf
                     End If
                 End If
-                ArrayStr = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
-                If Not ArrayStr = "" Then
+                FieldListSourceString = Saccess.GetControlProperty(FormNameString, ControlName, "RowSource")
+                If Not FieldListSourceString = "" Then
                     LoadEventProc1String += "        Dim " & ControlName & "Array As ArrayList" + vbCrLf
-                    LoadEventProc1String += "        " & ControlName & "Array = CommonAccessClass.FieldListItemListCreate(""" & ArrayStr & """)" + vbCrLf
+                    LoadEventProc1String += "        " & ControlName & "Array = CommonAccessClass.FieldListItemListCreate(""" & FieldListSourceString & """)" + vbCrLf
                     LoadEventProc1String += "        If " & ControlName & "Array.Count <> 0 then" + vbCrLf
                     LoadEventProc1String += "            " & ControlName & ".DataSource = " & ControlName & "Array" + vbCrLf
                     LoadEventProc1String += "            " & ControlName & ".DisplayMember = ""DisplayData""" + vbCrLf
