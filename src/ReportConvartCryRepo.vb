@@ -11,7 +11,6 @@ Imports System.Text
 ''' setPgBar are called only from it.
 ''' </summary>
 Public Class ReportConvartCryRepo
-    Const PixToTwip = 15
     ''' <summary>
     ''' Settings object supplied by the constructor; its OutputPath, SDKPath, MDBTargetFile and
     ''' TemplatePath decide where every generated file goes and which tool and database are used.

@@ -42,7 +42,7 @@ Public Class frmVersion
         Dim ws As New System.Diagnostics.ProcessStartInfo
         ws.CreateNoWindow = False
         ws.WindowStyle = ProcessWindowStyle.Minimized
-        ws.FileName = ("http://www.samplesoft.example/Ac/Index.htm")
+        ws.FileName = "http://www.samplesoft.example/Ac/Index.htm"
 
         ' With a URL as FileName, the shell opens the page in the default browser.
         System.Diagnostics.Process.Start(ws)
