@@ -419,7 +419,7 @@ Public Class FormConvart
         Dim ControlLeft As Integer
         Dim ControlTop As Integer
         Dim ContainerRow As System.Data.DataRow
-        Dim FormControlHeaderAry As New ArrayList
+        Dim ContainerControlArray As New ArrayList
         Dim SchemaXmlString As String
         Dim FormRecordSouceStringOneRow As String
         Dim DataSetNameString As String
@@ -571,7 +571,7 @@ Public Class FormConvart
             nomalControlArray.Clear()
             vSectionHeader.Clear()
             vSectionFooter.Clear()
-            FormControlHeaderAry.Clear()
+            ContainerControlArray.Clear()
             FriendWithEvents = ""
             ControlNewString = ""
             ControlPropertyString = ""
@@ -581,7 +581,7 @@ Public Class FormConvart
             ' Controls are handled in list order. This is also the order of their declarations,
             ' New statements and property blocks in the generated code.
             For controlGroupCnt = 0 To controlDs.Tables("ControlList").Rows.Count - 1
-                Dim ControlGroupCopyArray As System.Collections.ArrayList
+                Dim ChildControlArray As System.Collections.ArrayList
                 Dim controlNameString As String
                 Application.DoEvents()
                 Row = controlDs.Tables("ControlList").Rows(controlGroupCnt)
@@ -638,13 +638,13 @@ Public Class FormConvart
                 ' Every child returned for this control is added to its Controls collection. Any
                 ' control with children is remembered, so its layout is suspended and resumed
                 ' around the property settings.
-                ControlGroupCopyArray = Saccess.GetControlChild(FormNameString, controlNameString)
-                For cnt2 = 0 To ControlGroupCopyArray.Count - 1
-                    ControlPropertyString += "        Me." + controlNameString + ".Controls.Add(" & ControlGroupCopyArray(cnt2) & ")" + vbCrLf
+                ChildControlArray = Saccess.GetControlChild(FormNameString, controlNameString)
+                For cnt2 = 0 To ChildControlArray.Count - 1
+                    ControlPropertyString += "        Me." + controlNameString + ".Controls.Add(" & ChildControlArray(cnt2) & ")" + vbCrLf
                 Next
 
-                If Not ControlGroupCopyArray.Count = 0 Then
-                    FormControlHeaderAry.Add(controlNameString)
+                If Not ChildControlArray.Count = 0 Then
+                    ContainerControlArray.Add(controlNameString)
                 End If
 
                 ' GetControlProperty results are converted with CInt, so a non-numeric value
@@ -847,8 +847,8 @@ Public Class FormConvart
             Next
             ' SuspendLayout calls are appended after all New statements, so each container already
             ' exists when it is suspended.
-            For controlGroupCnt = 0 To FormControlHeaderAry.Count - 1
-                ControlNewString += "        Me." & FormControlHeaderAry(controlGroupCnt) & ".SuspendLayout()" + vbCrLf
+            For controlGroupCnt = 0 To ContainerControlArray.Count - 1
+                ControlNewString += "        Me." & ContainerControlArray(controlGroupCnt) & ".SuspendLayout()" + vbCrLf
             Next
 
             '縦の長さ
@@ -1063,8 +1063,8 @@ Public Class FormConvart
             Next
             ' Layout is resumed in the order it was suspended: containers first, then panels, then
             ' the data set EndInit and finally the form itself.
-            For controlGroupCnt = 0 To FormControlHeaderAry.Count - 1
-                ControlPropertyString += "        Me." & FormControlHeaderAry(controlGroupCnt) & ".ResumeLayout(False)" + vbCrLf
+            For controlGroupCnt = 0 To ContainerControlArray.Count - 1
+                ControlPropertyString += "        Me." & ContainerControlArray(controlGroupCnt) & ".ResumeLayout(False)" + vbCrLf
             Next
 
             If Not dr("Form_Heder_Height") = 0 Or Not vSectionHeader.Count = 0 Then
