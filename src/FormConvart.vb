@@ -1863,14 +1863,14 @@ Public Class FormConvart
         Dim Saccess As New MDBAccess(Com)
         Dim ControlLockString As String = ""
         Dim ControlModifiesString As String = ""
-        Dim FileString As String = ""
+        Dim ControlImageString As String = ""
 
         Dim dr As System.Data.DataRow
         Dim ControlXMLString As String
         Dim FormNameString As String
         Dim WorkString As String
         Dim formImageXMLString As String
-        Dim ResxOneString As String
+        Dim FormImageString As String
 
         ' The three entry patterns are built once and then copied for each control by replacing
         ' @@ControlName@@ and @@data@@.
@@ -1882,17 +1882,17 @@ Public Class FormConvart
         ControlModifiesString += "    <value>Assembly</value>" + vbCrLf
         ControlModifiesString += " </data>" + vbCrLf
 
-        FileString += " <data name=""@@ControlName@@.Image"" type=""System.Drawing.Bitmap, System.Drawing, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"" mimetype=""application/x-microsoft.net.object.bytearray.base64"">" + vbCrLf
-        FileString += "    <value>" + vbCrLf
-        FileString += "@@data@@"
-        FileString += "    </value>" + vbCrLf
-        FileString += " </data>" + vbCrLf
+        ControlImageString += " <data name=""@@ControlName@@.Image"" type=""System.Drawing.Bitmap, System.Drawing, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"" mimetype=""application/x-microsoft.net.object.bytearray.base64"">" + vbCrLf
+        ControlImageString += "    <value>" + vbCrLf
+        ControlImageString += "@@data@@"
+        ControlImageString += "    </value>" + vbCrLf
+        ControlImageString += " </data>" + vbCrLf
 
-        ResxOneString = " <data name=""$this.BackgroundImage"" type=""System.Drawing.Bitmap, System.Drawing, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"" mimetype=""application/x-microsoft.net.object.bytearray.base64"">" + vbCrLf
-        ResxOneString += "    <value>" + vbCrLf
-        ResxOneString += "@@data@@"
-        ResxOneString += "    </value>" + vbCrLf
-        ResxOneString += " </data>" + vbCrLf
+        FormImageString = " <data name=""$this.BackgroundImage"" type=""System.Drawing.Bitmap, System.Drawing, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a"" mimetype=""application/x-microsoft.net.object.bytearray.base64"">" + vbCrLf
+        FormImageString += "    <value>" + vbCrLf
+        FormImageString += "@@data@@"
+        FormImageString += "    </value>" + vbCrLf
+        FormImageString += " </data>" + vbCrLf
         For cnt = 0 To Ds.Tables("FormList").Rows.Count - 1
             dr = Ds.Tables("FormList").Rows(cnt)
             WorkString = Com.TemplatePath + "Resx.txt"
@@ -1918,14 +1918,14 @@ Public Class FormConvart
                 If Not IsDBNull(DlRow("BitMap_FileName")) Then
                     If Not DlRow("BitMap_FileName") = "" Then
                         TempString = ResXBitData(DlRow("BitMap_FileName"))
-                        ControlXMLString += FileString.Replace("@@ControlName@@", ControlName).Replace("@@data@@", TempString)
+                        ControlXMLString += ControlImageString.Replace("@@ControlName@@", ControlName).Replace("@@data@@", TempString)
                     End If
                 End If
             Next
             If Not IsDBNull(dr("BitMap_FileName")) Then
                 If Not dr("BitMap_FileName") = "" Then
                     TempString = ResXBitData(dr("BitMap_FileName"))
-                    formImageXMLString += ResxOneString.Replace("@@data@@", TempString)
+                    formImageXMLString += FormImageString.Replace("@@data@@", TempString)
                 End If
             End If
             ResxString = ResxString.Replace("@@ControlXML@@", ControlXMLString)
@@ -1952,7 +1952,7 @@ Public Class FormConvart
     Public Function ResXBitData(ByVal fileName As String) As String
         Dim Img As System.Drawing.Image
         Img = System.Drawing.Image.FromFile(fileName)
-        Dim ArrBmpName As String
+        Dim TempResxFile As String
         Dim StrmTextReader As StreamReader
 
         Dim rw As System.Resources.ResXResourceWriter
@@ -1964,9 +1964,9 @@ Public Class FormConvart
         rw.Close()
         Img.Dispose()
 
-        ArrBmpName = Com.TempPath + "\temp.resx"
+        TempResxFile = Com.TempPath + "\temp.resx"
 
-        StrmTextReader = New StreamReader(ArrBmpName, System.Text.Encoding.GetEncoding("utf-8"))
+        StrmTextReader = New StreamReader(TempResxFile, System.Text.Encoding.GetEncoding("utf-8"))
         ResXBitData = StrmTextReader.ReadToEnd()
         StrmTextReader.Close()
         ' InStr is 1-based while Substring is 0-based, so each cut starts one character after the
