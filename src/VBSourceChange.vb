@@ -199,8 +199,8 @@ Public Class VBSourceChange
                 Dim NewProcDec As String = ""
                 ' Rows returned here mark the procedure as an event handler of this form. With no
                 ' rows the header is left as written.
-                Dim VBSourceDetailTable As DataTable = objDBAcc.GetEventProc(FormNameString, SourceDetailObj.ProcName())
-                If VBSourceDetailTable.Rows.Count > 0 Then
+                Dim EventProcTable As DataTable = objDBAcc.GetEventProc(FormNameString, SourceDetailObj.ProcName())
+                If EventProcTable.Rows.Count > 0 Then
                     ' Copies the header up to and including the procedure name, with its original
                     ' spacing. NewString from the table then supplies the rest of the line.
                     For j = 0 To ProcNamePos
@@ -211,14 +211,14 @@ Public Class VBSourceChange
 
                     ' Form-level events use MyBase in place of the control name placeholder. Only
                     ' the OnLoad event starts load code.
-                    If VBSourceDetailTable.Rows(0).Item("Control_Name") = "Form" Then
-                        SourceCollection.Detail(i).NewSource = NewProcDec & CStr(VBSourceDetailTable.Rows(0).Item("NewString")).Replace("@@ControlName@@", "MyBase") 'VB6の動作があやしいので特殊な処理
-                        If VBSourceDetailTable.Rows(0).Item("Event_Name") = "OnLoad" Then
+                    If EventProcTable.Rows(0).Item("Control_Name") = "Form" Then
+                        SourceCollection.Detail(i).NewSource = NewProcDec & CStr(EventProcTable.Rows(0).Item("NewString")).Replace("@@ControlName@@", "MyBase") 'VB6の動作があやしいので特殊な処理
+                        If EventProcTable.Rows(0).Item("Event_Name") = "OnLoad" Then
                             blnIsFormOnLoad = True
                         End If
                     Else
                         ' Control events put the control's name in place of the placeholder.
-                        SourceCollection.Detail(i).NewSource = NewProcDec & CStr(VBSourceDetailTable.Rows(0).Item("NewString")).Replace("@@ControlName@@", VBSourceDetailTable.Rows(0).Item("Control_Name"))
+                        SourceCollection.Detail(i).NewSource = NewProcDec & CStr(EventProcTable.Rows(0).Item("NewString")).Replace("@@ControlName@@", EventProcTable.Rows(0).Item("Control_Name"))
                         blnIsFormOnLoad = False
                     End If
 
@@ -227,11 +227,11 @@ Public Class VBSourceChange
                     ' ExchangeSoruce holds before/after pairs separated by "/". For example,
                     ' "A/B/C/D" gives A→B and C→D. Pairs with an empty before part are skipped, so
                     ' a blank field adds none.
-                    Dim t() As String = VBSourceDetailTable.Rows(0).Item("ExchangeSoruce").ToString.Split("/")
-                    For j = 0 To UBound(t) Step 2
-                        If Not (t(j) = "") Then
-                            ExchangeBeforeArray.Add(t(j))
-                            ExchangeAfterArray.Add(t(j + 1))
+                    Dim ExchangePairs() As String = EventProcTable.Rows(0).Item("ExchangeSoruce").ToString.Split("/")
+                    For j = 0 To UBound(ExchangePairs) Step 2
+                        If Not (ExchangePairs(j) = "") Then
+                            ExchangeBeforeArray.Add(ExchangePairs(j))
+                            ExchangeAfterArray.Add(ExchangePairs(j + 1))
                         End If
                     Next
                 End If
