@@ -57,9 +57,9 @@ Public Class ReportConvartCryRepo
         crxApplication.SetLicenseKeycode("YOUR-LICENSE-KEYCODE")
         Dim crxReport As CRAXDRT.Report
         Ret = False
-        Dim RecordSouceString As String
+        Dim SchemaXmlString As String
         Dim RecordTableString As String
-        Dim ReportList As DataRow
+        Dim ReportRow As DataRow
         Dim i As Integer
         '印刷出力用コードの作成
         ReportCodeString = ReportCodeString & "    'レポートの表示" + vbCrLf
@@ -81,8 +81,8 @@ Public Class ReportConvartCryRepo
         ' One pass per Access report: write its schema and typed dataset, add its Case to the
         ' generated code, build the Crystal report, then save the .rpt and its .vb class.
         For i = 0 To Ds.Tables("ReportList").Rows.Count - 1
-            ReportList = Ds.Tables("ReportList").Rows(i)
-            Dim ReportNameObj As Object = ReportList("Report_Name")
+            ReportRow = Ds.Tables("ReportList").Rows(i)
+            Dim ReportNameObj As Object = ReportRow("Report_Name")
             ReportNameArray.Add(ReportNameObj)
             ' Set inside the loop, so Ret stays False only when the ReportList table has no rows.
             Ret = True
@@ -97,7 +97,7 @@ Public Class ReportConvartCryRepo
             Dim GroupNameList As New Hashtable
 
 
-            Dim SectionDs As System.Data.DataTable
+            Dim GroupTable As System.Data.DataTable
 
             Dim GroupField As String
             Dim GroupSortOrder As Integer
@@ -118,24 +118,24 @@ Public Class ReportConvartCryRepo
             msg = "レポート " & ReportNameObj & "を処理しています。"
             setPgBar(msg)
 
-            Dim RecodrSourceTable As String
+            Dim ReportRecordSource As String
             ' Cleared so that a report without a usable record source gets no schema or table of
             ' the report before, and its Case creates a plain DataSet.
-            RecordSouceString = ""
+            SchemaXmlString = ""
             RecordTableString = ""
 
             'レポートのレコードソース （クエリ）を設定する。
-            RecodrSourceTable = objDBACC.GetReportProperty(ReportNameObj, "-1", "RecordSource")
+            ReportRecordSource = objDBACC.GetReportProperty(ReportNameObj, "-1", "RecordSource")
             ' An empty string or "-1" means the report has no usable record source, so no schema
             ' or dataset is produced and nothing is added to RecodeSouceArray.
-            If RecodrSourceTable <> "" And RecodrSourceTable <> "-1" Then
+            If ReportRecordSource <> "" And ReportRecordSource <> "-1" Then
                 ' The dataset class name is the report name plus "ReportDataSet" with full-width
                 ' digits turned into ASCII ones, e.g. "Sales１" gives "Sales1ReportDataSet".
                 RecordSourceDsName = ChangeDatasetName(ReportNameObj & "ReportDataSet")
                 ' RecordTableString, passed here, is the value the generated code later assigns to
                 ' the preview form's TableName.
-                RecordSouceString = objDBACC.GetRecordSouceXMLReport(RecodrSourceTable, RecordSourceDsName, RecordTableString)
-                If RecordSouceString <> "" Then
+                SchemaXmlString = objDBACC.GetRecordSouceXMLReport(ReportRecordSource, RecordSourceDsName, RecordTableString)
+                If SchemaXmlString <> "" Then
                     'ラベルレポートのレコードソースを保存
                     Dim ReportTableInfoFile As String
                     Dim sw As StreamWriter
@@ -148,8 +148,8 @@ Public Class ReportConvartCryRepo
                     System.Text.Encoding.GetEncoding(1200))
                     ' Renaming the default "NewDataSet" makes the generated typed DataSet class
                     ' carry the name that the generated OpenReport code creates with New.
-                    RecordSouceString = RecordSouceString.Replace("NewDataSet", RecordSourceDsName)
-                    sw.Write(RecordSouceString)
+                    SchemaXmlString = SchemaXmlString.Replace("NewDataSet", RecordSourceDsName)
+                    sw.Write(SchemaXmlString)
                     sw.Flush()
                     sw.Close()
 
@@ -219,7 +219,7 @@ CheckEventsEnd:
             ' it creates are named after the report and the dataset built above.
             ReportCodeString = ReportCodeString & "            Case """ & ReportNameObj & """" + vbCrLf
             ReportCodeString = ReportCodeString & "                Dim rpt As New " & ReportNameObj & vbCrLf
-            ReportCodeString = ReportCodeString & "                Dim ds As New " & If(RecordSouceString = "", "System.Data.DataSet", RecordSourceDsName) & vbCrLf
+            ReportCodeString = ReportCodeString & "                Dim ds As New " & If(SchemaXmlString = "", "System.Data.DataSet", RecordSourceDsName) & vbCrLf
             ReportCodeString = ReportCodeString & "                frmPreview.TargetDataSet = ds" + vbCrLf
             ReportCodeString = ReportCodeString & "                frmPreview.Report = rpt" + vbCrLf
             ' The table name is written into the generated code as a quoted string literal.
@@ -231,14 +231,14 @@ CheckEventsEnd:
             ' e.g. OpenReport("Sales", PrintType.acViewPreview, "SalesQuery2", "") would use
             ' "SalesQuery2".
             ReportCodeString = ReportCodeString & "                If Filter = """" Then" + vbCrLf
-            ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = """ & RecodrSourceTable.Replace("""", """""") & """" + vbCrLf
+            ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = """ & ReportRecordSource.Replace("""", """""") & """" + vbCrLf
             ReportCodeString = ReportCodeString & "                Else" + vbCrLf
             ReportCodeString = ReportCodeString & "                    frmPreview.RecordSource = Filter" + vbCrLf
             ReportCodeString = ReportCodeString & "                End If" + vbCrLf
 
             ' Rows of this table describe the report's groups in order; each row becomes Crystal
             ' group number GroupCount with sections GH(n) and GF(n), where n = GroupCount + 1.
-            SectionDs = objDBACC.GetReportGroup(ReportNameObj)
+            GroupTable = objDBACC.GetReportGroup(ReportNameObj)
             'レポートつくっちゃうよ
             crxReport = crxApplication.NewReport()
 
@@ -248,28 +248,28 @@ CheckEventsEnd:
                 ' The Access file and record source become the report's single database table; the
                 ' empty Catch lets the report be built without it, and the group setup below reads
                 ' Tables.Item(1) inside its own Try.
-                crxReport.Database.Tables.Add(Com.MDBTargetFile, RecodrSourceTable)
+                crxReport.Database.Tables.Add(Com.MDBTargetFile, ReportRecordSource)
             Catch
             End Try
-            ' Orientation, paper size and margins are copied from the ReportList row as they
+            ' Orientation, paper size and margins are copied from ReportRow as they
             ' stand, with no unit conversion.
-            crxReport.PaperOrientation = ReportList("Report_Orientation")
+            crxReport.PaperOrientation = ReportRow("Report_Orientation")
             Try
-                crxReport.PaperSize = ReportList("Report_PaperSize")    'プリンター依存性あり。エラーを出したくないのでトラップ
+                crxReport.PaperSize = ReportRow("Report_PaperSize")    'プリンター依存性あり。エラーを出したくないのでトラップ
             Catch
             End Try
 
-            crxReport.LeftMargin = ReportList("Report_LeftMargin")
-            crxReport.TopMargin = ReportList("Report_TopMargin")
-            crxReport.RightMargin = ReportList("Report_RightMargin")
-            crxReport.BottomMargin = ReportList("Report_BottomMargin")
-            ' These heights from the ReportList row are only defaults; SetSectionInfo below
+            crxReport.LeftMargin = ReportRow("Report_LeftMargin")
+            crxReport.TopMargin = ReportRow("Report_TopMargin")
+            crxReport.RightMargin = ReportRow("Report_RightMargin")
+            crxReport.BottomMargin = ReportRow("Report_BottomMargin")
+            ' These heights from ReportRow are only defaults; SetSectionInfo below
             ' overwrites each with the section's own Height property whenever that is not -1.
-            crxReport.Sections("RH").Height = ReportList("Report_Heder_Height")
-            crxReport.Sections("PH").Height = ReportList("Report_PageHeder_Height")
-            crxReport.Sections("D").Height = ReportList("Report_Detail_Height")
-            crxReport.Sections("PF").Height = ReportList("Report_PageFooter_Height")
-            crxReport.Sections("RF").Height = ReportList("Report_Footer_Height")
+            crxReport.Sections("RH").Height = ReportRow("Report_Heder_Height")
+            crxReport.Sections("PH").Height = ReportRow("Report_PageHeder_Height")
+            crxReport.Sections("D").Height = ReportRow("Report_Detail_Height")
+            crxReport.Sections("PF").Height = ReportRow("Report_PageFooter_Height")
+            crxReport.Sections("RF").Height = ReportRow("Report_Footer_Height")
 
             '' レポートの各セクション属性を設定
             SetSectionInfo(objDBACC, crxReport, "D", ReportNameObj, ReportSection.Detail)
@@ -284,8 +284,8 @@ CheckEventsEnd:
             ' cnt counts group headers and footers that are actually shown, so hidden ones take no
             ' Access section number.
             cnt = 0
-            For GroupCount = 0 To SectionDs.Rows.Count - 1
-                GroupSortOrderDr = SectionDs.Rows(GroupCount)
+            For GroupCount = 0 To GroupTable.Rows.Count - 1
+                GroupSortOrderDr = GroupTable.Rows(GroupCount)
                 GroupField = GroupSortOrderDr("ControlSource")
                 Dim GroupOnCode As Object
                 GroupOnCode = GroupSortOrderDr("GroupOn")
@@ -323,8 +323,8 @@ CheckEventsEnd:
                 End If
                 ' Header and footer of group n share one field reference, e.g. table "Orders" and
                 ' ControlSource "Category" give "{Orders.Category}" under both "GH1" and "GF1".
-                GroupNameList("GH" & CStr(GroupCount + 1)) = "{" + RecodrSourceTable + "." + GroupSortOrderDr("ControlSource") + "}"
-                GroupNameList("GF" & CStr(GroupCount + 1)) = "{" + RecodrSourceTable + "." + GroupSortOrderDr("ControlSource") + "}"
+                GroupNameList("GH" & CStr(GroupCount + 1)) = "{" + ReportRecordSource + "." + GroupSortOrderDr("ControlSource") + "}"
+                GroupNameList("GF" & CStr(GroupCount + 1)) = "{" + ReportRecordSource + "." + GroupSortOrderDr("ControlSource") + "}"
 
                 ' Everything from the field lookup to the section setup is in one Try; if any step
                 ' fails, for example the field name is not in the table, the rest of this group is
@@ -769,7 +769,7 @@ CheckEventsEnd:
                                             ' Sum([Price])" becomes "formula =
                                             ' Sum({Orders.Price})".
                                             If ScriptString.IndexOf("[") <> 0 Then
-                                                SorceField = SorceField.Replace("[", "{" & RecodrSourceTable & ".")
+                                                SorceField = SorceField.Replace("[", "{" & ReportRecordSource & ".")
                                                 SorceField = SorceField.Replace("]", "}")
                                             End If
 
@@ -846,7 +846,7 @@ CheckEventsEnd:
                                     'コード生成できる場合はすべてフィールドオブジェクトにする。
                                     'コントロールソースはLTRIM(STR([税込単価]))の様なものには対応できない
                                     'コントロールソースに[tet21]としておく
-                                    filed = "{" & RecodrSourceTable & "." & ScriptString & "}"
+                                    filed = "{" & ReportRecordSource & "." & ScriptString & "}"
 
                                     ' A plain source is bound as a database field, e.g.
                                     ' ControlSource "Price" with table "Orders" gives
